@@ -1,0 +1,153 @@
+Imports isiGcoConnector2022S
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Public Class FrmAssistencia
+    Inherits System.Windows.Forms.Form
+
+    'Requerido pelo Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Tb_TotalCusto As System.Windows.Forms.TextBox
+    Friend WithEvents Tb_Mat As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Tb_TotalInt As System.Windows.Forms.TextBox
+    Friend WithEvents Tb_IvaInt As System.Windows.Forms.TextBox
+    Friend WithEvents Tb_ValorInt As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents Tb_MrgVenda As System.Windows.Forms.TextBox
+    Friend WithEvents Tb_MrgCusto As System.Windows.Forms.TextBox
+    Friend WithEvents Tb_MrgValor As System.Windows.Forms.TextBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Tb_Postal As System.Windows.Forms.TextBox
+    Friend WithEvents Tb_Locali As System.Windows.Forms.TextBox
+    Friend WithEvents Tb_Morada As System.Windows.Forms.TextBox
+    Friend WithEvents Bt_Postal As System.Windows.Forms.Button
+    Friend WithEvents Desc_CPostal As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents tb_Contacto As System.Windows.Forms.TextBox
+    Friend WithEvents bt_Assist As System.Windows.Forms.Button
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Tb_SerExterno As System.Windows.Forms.TextBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents cb_Prior As System.Windows.Forms.ComboBox
+    Friend WithEvents Bt_Orc As System.Windows.Forms.Button
+    Friend WithEvents Bt_Etiqueta As System.Windows.Forms.Button
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Tb_Acess As System.Windows.Forms.TextBox
+    Friend WithEvents Tb_Marca As System.Windows.Forms.TextBox
+    Friend WithEvents Tb_Modelo As System.Windows.Forms.TextBox
+    Friend WithEvents Tb_RefCli As System.Windows.Forms.TextBox
+    Friend WithEvents Bt_Relat As System.Windows.Forms.Button
+    Friend WithEvents Tb_DataTerm As System.Windows.Forms.TextBox
+    Friend WithEvents Dtp_DataEnc As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Dtp_DataTerm As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Tb_DataEnc As System.Windows.Forms.TextBox
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Tb_Obs As System.Windows.Forms.TextBox
+
+
+#Region "Definiçao Variaveis"
+
+
+    Dim DtAplic As Data.DataTable
+
+    Dim sTpDocCIN As String
+    Dim sSerieCIN As String
+
+    Dim sTpDocFT As String
+    Dim sSerieFT As String
+    Dim sTpDocOrc As String
+    Dim sSerieOrc As String
+
+    Dim sArmazem As String
+    Dim sSetor As String
+    Dim sDescArtigo As String
+    ''' <summary>
+    ''' The type is Decimal, so lCustoHora keeps fractional amounts such as 12.50 exactly.
+    ''' </summary>
+    Dim lCustoHora As Decimal
+    Dim bFacDetalhe As Boolean
+
+
+    ''' <summary>
+    ''' Fields declared with Dim are private to this class and shared by all of its partial files.
+    ''' These three are Public so the code that opens the form can set or read them.
+    ''' </summary>
+    Public bRefresca As Boolean
+    ''' <summary>
+    ''' Long is 64-bit, so inNumero holds every Integer value and more.
+    ''' </summary>
+    Public inNumero As Long
+    Public bNovaOrdem As Boolean
+
+    ''' <summary>
+    ''' Short holds -32768 to 32767. Converting a wider value outside that range into iEstado or
+    ''' iUserNivel raises OverflowException.
+    ''' </summary>
+    Dim iEstado As Short
+    Dim bNovoEquip As Boolean
+    Dim iUserNivel As Short
+    ''' <summary>
+    ''' These Decimal totals start at 0 and hold exact base-10 amounts, so adding money values does
+    ''' not build up binary rounding error.
+    ''' </summary>
+    Dim dTotalMao As Decimal
+    Dim dTotalMat As Decimal
+    Dim dTotalAssist As Decimal
+    Dim dTotalExterno As Decimal
+
+    ''' <summary>
+    ''' These arrays are declared without bounds, so each stays Nothing until ReDim gives it
+    ''' storage. Code that reads Length or loops over one must check for Nothing first.
+    ''' </summary>
+    Dim RegistosAApagar_Ext() As Long
+    Dim RegistosAApagar_Ope() As Long
+    Dim RegistosAApagar_Mat() As Long
+    Dim ConsumosAApagar() As String
+
+    Dim sClienteCF As String
+    Dim iTipoPreco As Short
+
+    Dim sCLMail As String
+    Dim sCLTel As String
+
+    Dim bBarras As Boolean
+    Dim dtBarras As Data.DataTable
+
+
+    Dim sRgIvaERP As String
+#End Region
+
+#Region "Constantes"
+
+    ''' <summary>
+    ''' Private Const values are fixed and cannot be reassigned at run time. Any comparison against
+    ''' them matches these exact strings, including case.
+    ''' </summary>
+    Private Const NIFCF As String = "Consumidor Final"
+    Private Const SageConf_Bisiness_win As String = "Business.win"
+    Private Const SageConf_100c_win As String = "100c.win"
+
+#End Region
+
+    ''' <summary>
+    ''' This field is declared without New, so mDocCom is Nothing until something assigns it.
+    ''' </summary>
+    Dim mDocCom As DocumentoComercial
+
+End Class
