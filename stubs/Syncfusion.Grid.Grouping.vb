@@ -1,0 +1,483 @@
+' Stand-in for Syncfusion's GridGroupingControl (paid, not to be had here): a DataGridView that
+' binds a DataTable, lays out its columns by the descriptors, and shows one caption row per value
+' of a grouped column, with the records under it. Designer-only looks are accepted and ignored.
+Imports Syncfusion.Windows.Forms.Grid
+
+Namespace Syncfusion.Windows.Forms.Grid.Grouping
+    Public Class GridGroupingControl
+        Inherits UserControl
+        Implements System.ComponentModel.ISupportInitialize
+
+        Friend ReadOnly Vista As New DataGridView With {.Dock = DockStyle.Fill, .AutoGenerateColumns = False,
+            .AllowUserToResizeRows = False, .RowHeadersWidth = 24, .MultiSelect = False,
+            .SelectionMode = DataGridViewSelectionMode.CellSelect, .BackgroundColor = SystemColors.Control}
+        Private mDados As DataTable
+        Private mGrupos As New Dictionary(Of String, List(Of DataGridViewRow))
+        Public ReadOnly Property TableDescriptor As New GridTableDescriptor(Me)
+        Public ReadOnly Property Table As GridTable
+        Public ReadOnly Property TableControl As GridTableControl
+        Public ReadOnly Property TableOptions As New GridTableOptions
+        Public ReadOnly Property TopLevelGroupOptions As New GridGroupOptions
+        Public ReadOnly Property ChildGroupOptions As New GridGroupOptions
+        Public ReadOnly Property TableModel As New GridTableModel
+        ' looks of the designer, accepted and ignored
+        Public Property VersionInfo As String
+        Public Property GridVisualStyles As Syncfusion.Windows.Forms.GridVisualStyles
+        Public Property EnableAutoSize As Boolean
+        Public Property AllowedOptimizations As Syncfusion.Grouping.EngineOptimizations
+        Public Property ActivateCurrentCellBehavior As GridCellActivateAction
+        Public Property AlphaBlendSelectionColor As Color
+        Public Property ShowCurrentCellBorderBehavior As GridShowCurrentCellBorder
+        Public Property UseRightToLeftCompatibleTextBox As Boolean
+
+        Public Event TableControlCurrentCellControlDoubleClick(ByVal sender As Object, ByVal e As GridTableControlControlEventArgs)
+
+        Public Sub New()
+            Table = New GridTable(Me)
+            TableControl = New GridTableControl(Me)
+            Controls.Add(Vista)
+            AddHandler Vista.DataError, Sub(s, e) e.ThrowException = False
+            AddHandler Vista.CellDoubleClick, AddressOf Vista_CellDoubleClick
+            AddHandler Vista.CellFormatting, AddressOf Vista_CellFormatting
+        End Sub
+
+        Public Shadows Property BorderStyle As BorderStyle
+            Get
+                Return Vista.BorderStyle
+            End Get
+            Set(value As BorderStyle)
+                Vista.BorderStyle = value
+            End Set
+        End Property
+
+        Public Property DataSource As Object
+            Get
+                Return mDados
+            End Get
+            Set(value As Object)
+                mDados = TryCast(value, DataTable)
+                TableDescriptor.Inicia(mDados)
+                Refresca()
+            End Set
+        End Property
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+
+        Private mConfirma As Boolean
+        ' Commits the cell and the row being edited, so the records hold what is typed.
+        Friend Sub Confirma()
+            If mConfirma OrElse mDados Is Nothing OrElse TableDescriptor.GroupedColumns.Count > 0 Then Exit Sub
+            mConfirma = True
+            Try
+                Vista.EndEdit()
+                Dim cm = TryCast(BindingContext?(mDados.DefaultView), CurrencyManager)
+                If cm IsNot Nothing Then cm.EndCurrentEdit()
+            Finally
+                mConfirma = False
+            End Try
+        End Sub
+
+        Friend Function ColunasVisiveis() As List(Of GridColumnDescriptor)
+            Return TableDescriptor.VisibleColumns.Nomes.Select(Function(n) TableDescriptor.Columns(n)).ToList()
+        End Function
+
+        ' The records, in group order when grouped.
+        Friend Function Registos() As List(Of DataRowView)
+            If mDados Is Nothing Then Return New List(Of DataRowView)
+            Dim l = mDados.DefaultView.Cast(Of DataRowView).Where(Function(r) Not r.IsNew).ToList()
+            If TableDescriptor.GroupedColumns.Count > 0 Then
+                Dim g = TableDescriptor.GroupedColumns(0)
+                l = l.OrderBy(Function(r) r(g).ToString(), StringComparer.CurrentCulture).ToList()
+            End If
+            Return l
+        End Function
+
+        Private Function Texto(ByVal r As DataRowView, ByVal c As GridColumnDescriptor) As String
+            Dim v = r(c.MappingName)
+            If IsDBNull(v) Then Return ""
+            Dim f = c.Appearance.AnyRecordFieldCell.Format
+            If f <> "" AndAlso TypeOf v Is IFormattable Then Return CType(v, IFormattable).ToString(f, Nothing)
+            Return v.ToString()
+        End Function
+
+        ' Each shown row as its cells' text; a group caption as one text.
+        Friend Function LinhasVisiveis() As List(Of String())
+            Dim cols = ColunasVisiveis()
+            Dim l As New List(Of String())
+            Dim sGrupo As String = Nothing
+            For Each r In Registos()
+                If TableDescriptor.GroupedColumns.Count > 0 Then
+                    Dim g = r(TableDescriptor.GroupedColumns(0)).ToString()
+                    If g <> sGrupo Then sGrupo = g : l.Add(New String() {Legenda(g)})
+                    If Not mGrupos.ContainsKey(g) OrElse Not mGrupos(g).First().Visible Then Continue For
+                End If
+                l.Add(cols.Select(Function(c) Texto(r, c)).ToArray())
+            Next
+            Return l
+        End Function
+
+        Private Function Legenda(ByVal g As String) As String
+            Dim n = Registos().Where(Function(r) r(TableDescriptor.GroupedColumns(0)).ToString() = g).Count()
+            Return TableDescriptor.Columns(TableDescriptor.GroupedColumns(0)).HeaderText & ": " & g & " - " & n & " Items"
+        End Function
+
+        Friend Sub MostraGrupos(ByVal bMostra As Boolean)
+            For Each l In mGrupos.Values
+                For Each r In l
+                    If r.Index <> Vista.NewRowIndex Then r.Visible = bMostra
+                Next
+            Next
+        End Sub
+
+        ' Rebuilds the columns and rows from the descriptors.
+        Friend Sub Refresca()
+            Vista.DataSource = Nothing
+            Vista.Rows.Clear()
+            Vista.Columns.Clear()
+            mGrupos.Clear()
+            If mDados Is Nothing Then Exit Sub
+            Dim bAgrupado = TableDescriptor.GroupedColumns.Count > 0
+            For Each c In ColunasVisiveis()
+                Dim st = c.Appearance.AnyRecordFieldCell
+                Dim col As DataGridViewColumn
+                If st.CellType = "ComboBox" AndAlso st.DataSource IsNot Nothing AndAlso Not bAgrupado Then
+                    col = New DataGridViewComboBoxColumn With {.DataSource = st.DataSource, .ValueMember = st.ValueMember,
+                        .DisplayMember = If(st.DisplayMember = "", st.ValueMember, st.DisplayMember),
+                        .DisplayStyle = DataGridViewComboBoxDisplayStyle.ComboBox}
+                ElseIf mDados.Columns(c.MappingName).DataType Is GetType(Boolean) Then
+                    col = New DataGridViewCheckBoxColumn
+                Else
+                    col = New DataGridViewTextBoxColumn
+                End If
+                col.Name = c.MappingName
+                If Not bAgrupado Then col.DataPropertyName = c.MappingName
+                col.SortMode = DataGridViewColumnSortMode.NotSortable
+                Vista.Columns.Add(col)
+                Aplica(c)
+            Next
+            If Not bAgrupado Then
+                Dim dv = mDados.DefaultView
+                dv.AllowNew = TableDescriptor.AllowNew
+                dv.AllowDelete = TableDescriptor.AllowRemove
+                Vista.AllowUserToAddRows = TableDescriptor.AllowNew
+                Vista.AllowUserToDeleteRows = TableDescriptor.AllowRemove
+                Vista.ReadOnly = Not TableDescriptor.AllowEdit
+                Vista.DataSource = dv
+            Else
+                Vista.AllowUserToAddRows = False
+                Vista.AllowUserToDeleteRows = False
+                Vista.ReadOnly = True
+                If Vista.Columns.Count = 0 Then Exit Sub
+                Dim g = TableDescriptor.GroupedColumns(0)
+                For Each r In Registos()
+                    Dim k = r(g).ToString()
+                    If Not mGrupos.ContainsKey(k) Then
+                        Dim i = Vista.Rows.Add()
+                        Vista.Rows(i).Tag = k
+                        Vista.Rows(i).Cells(0).Value = Legenda(k)
+                        Vista.Rows(i).DefaultCellStyle.Font = New Font(Vista.Font, FontStyle.Bold)
+                        Vista.Rows(i).DefaultCellStyle.BackColor = SystemColors.ControlLight
+                        mGrupos(k) = New List(Of DataGridViewRow)
+                    End If
+                    Dim j = Vista.Rows.Add(Vista.Columns.Cast(Of DataGridViewColumn).Select(Function(c) r(c.Name)).ToArray())
+                    Vista.Rows(j).Tag = r
+                    mGrupos(k).Add(Vista.Rows(j))
+                Next
+            End If
+        End Sub
+
+        ' Width, header, read-only, format and alignment of a shown column.
+        Friend Sub Aplica(ByVal c As GridColumnDescriptor)
+            If Not Vista.Columns.Contains(c.MappingName) Then Exit Sub
+            Dim col = Vista.Columns(c.MappingName)
+            Dim st = c.Appearance.AnyRecordFieldCell
+            col.Width = Math.Max(c.Width, 5)
+            col.HeaderText = c.HeaderText
+            col.ReadOnly = c.ReadOnly
+            col.DefaultCellStyle.Format = st.Format
+            col.DefaultCellStyle.Alignment = CType([Enum].Parse(GetType(DataGridViewContentAlignment),
+                st.VerticalAlignment.ToString() & st.HorizontalAlignment.ToString()), DataGridViewContentAlignment)
+        End Sub
+
+        Private Sub Vista_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs)
+            ' a caption row shows its text across the row, not formatted as the column
+            If e.RowIndex >= 0 AndAlso TypeOf Vista.Rows(e.RowIndex).Tag Is String Then e.FormattingApplied = True
+        End Sub
+
+        Private Sub Vista_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+            If e.RowIndex < 0 Then Exit Sub
+            Dim r = Vista.Rows(e.RowIndex)
+            If TypeOf r.Tag Is String Then
+                ' a caption's double-click shows or hides its group
+                Dim l = mGrupos(CStr(r.Tag))
+                Dim b = Not l.First().Visible
+                Vista.CurrentCell = r.Cells(0)
+                For Each x In l : x.Visible = b : Next
+                Exit Sub
+            End If
+            If Table.CurrentRecord IsNot Nothing Then
+                RaiseEvent TableControlCurrentCellControlDoubleClick(Me, New GridTableControlControlEventArgs(TableControl))
+            End If
+        End Sub
+
+        ''' <summary>Raises the double-click of the current record (Enter in a pick list).</summary>
+        Friend Sub EscolheActual()
+            If Table.CurrentRecord IsNot Nothing Then
+                RaiseEvent TableControlCurrentCellControlDoubleClick(Me, New GridTableControlControlEventArgs(TableControl))
+            End If
+        End Sub
+    End Class
+
+    Public Class GridTable
+        Inherits Syncfusion.Grouping.Table
+        Friend Sub New(ByVal g As GridGroupingControl)
+            MyBase.New(g)
+        End Sub
+    End Class
+
+    Public Class GridTableControl
+        Friend ReadOnly Grelha As GridGroupingControl
+        Friend Sub New(ByVal g As GridGroupingControl)
+            Grelha = g
+        End Sub
+        Public ReadOnly Property Table As GridTable
+            Get
+                Return Grelha.Table
+            End Get
+        End Property
+    End Class
+
+    Public Class GridTableControlControlEventArgs
+        Inherits EventArgs
+        Public ReadOnly Property TableControl As GridTableControl
+        Public Sub New(ByVal tc As GridTableControl)
+            TableControl = tc
+        End Sub
+    End Class
+
+    Public Class GridTableOptions
+        Public Property AllowSortColumns As Boolean
+        Public Property ListBoxSelectionColorOptions As GridListBoxSelectionColorOptions
+        Public Property ListBoxSelectionMode As SelectionMode
+        Public Property AllowSelection As GridSelectionFlags
+        Public Property ShowRecordPlusMinus As Boolean
+    End Class
+
+    Public Class GridGroupOptions
+        Public Property ShowCaption As Boolean
+        Public Property ShowFilterBar As Boolean
+        Public Property ShowAddNewRecordBeforeDetails As Boolean
+        Public Property ShowAddNewRecordAfterDetails As Boolean
+    End Class
+
+    Public Class GridTableModel
+        Public ReadOnly Property Options As New GridModelOptions
+        Public ReadOnly Property Properties As New GridModelProperties
+    End Class
+    Public Class GridModelOptions
+        Public Property AlphaBlendSelectionColor As Color
+    End Class
+    Public Class GridModelProperties
+        Public Property PrintFrame As Boolean
+    End Class
+
+    Public Class GridColumnAppearance
+        Public ReadOnly Property AnyRecordFieldCell As New GridStyleInfo
+    End Class
+
+    Public Class GridFilterRowOptions
+        Public Property AllowCustomFilter As Boolean
+    End Class
+
+    Public Class GridColumnDescriptor
+        Private ReadOnly mGrelha As GridGroupingControl
+        Private mWidth As Integer = 100
+        Private mHeaderText As String
+        Private mReadOnly As Boolean
+        Public ReadOnly Property MappingName As String
+        Public ReadOnly Property Appearance As New GridColumnAppearance
+        Public ReadOnly Property FilterRowOptions As New GridFilterRowOptions
+        Public Property AllowFilter As Boolean
+
+        Friend Sub New(ByVal g As GridGroupingControl, ByVal sNome As String)
+            mGrelha = g
+            MappingName = sNome
+            mHeaderText = sNome
+            Appearance.AnyRecordFieldCell.Alterado = Sub()
+                                                         Dim st = Appearance.AnyRecordFieldCell
+                                                         If st.CellType = "ComboBox" Then mGrelha.Refresca() Else mGrelha.Aplica(Me)
+                                                     End Sub
+        End Sub
+        Public Property Width As Integer
+            Get
+                Return mWidth
+            End Get
+            Set(value As Integer)
+                mWidth = value : mGrelha.Aplica(Me)
+            End Set
+        End Property
+        Public Property HeaderText As String
+            Get
+                Return mHeaderText
+            End Get
+            Set(value As String)
+                mHeaderText = value : mGrelha.Aplica(Me)
+            End Set
+        End Property
+        Public Property [ReadOnly] As Boolean
+            Get
+                Return mReadOnly
+            End Get
+            Set(value As Boolean)
+                mReadOnly = value : mGrelha.Aplica(Me)
+            End Set
+        End Property
+    End Class
+
+    Public Class GridColumnDescriptorCollectionEnumerator
+        Implements IEnumerator
+        Private ReadOnly mLista As List(Of GridColumnDescriptor)
+        Private mPos As Integer = -1
+        Friend Sub New(ByVal l As List(Of GridColumnDescriptor))
+            mLista = l
+        End Sub
+        Public ReadOnly Property Current As Object Implements IEnumerator.Current
+            Get
+                Return mLista(mPos)
+            End Get
+        End Property
+        Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
+            mPos += 1
+            Return mPos < mLista.Count
+        End Function
+        Public Sub Reset() Implements IEnumerator.Reset
+            mPos = -1
+        End Sub
+    End Class
+
+    Public Class GridColumnDescriptorCollection
+        Implements IEnumerable
+        Friend ReadOnly Lista As New List(Of GridColumnDescriptor)
+        Default Public ReadOnly Property Item(ByVal sNome As String) As GridColumnDescriptor
+            Get
+                Return Lista.First(Function(c) String.Equals(c.MappingName, sNome, StringComparison.OrdinalIgnoreCase))
+            End Get
+        End Property
+        Default Public ReadOnly Property Item(ByVal i As Integer) As GridColumnDescriptor
+            Get
+                Return Lista(i)
+            End Get
+        End Property
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Lista.Count
+            End Get
+        End Property
+        Public Function GetEnumerator() As GridColumnDescriptorCollectionEnumerator
+            Return New GridColumnDescriptorCollectionEnumerator(Lista)
+        End Function
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return GetEnumerator()
+        End Function
+    End Class
+
+    ''' <summary>Column names shown, or grouped by; a change rebuilds the grid.</summary>
+    Public Class GridNomesColunas
+        Private ReadOnly mGrelha As GridGroupingControl
+        Friend ReadOnly Nomes As New List(Of String)
+        Friend Sub New(ByVal g As GridGroupingControl)
+            mGrelha = g
+        End Sub
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Nomes.Count
+            End Get
+        End Property
+        Default Public ReadOnly Property Item(ByVal i As Integer) As String
+            Get
+                Return Nomes(i)
+            End Get
+        End Property
+        Public Sub Add(ByVal sNome As String)
+            Nomes.Add(mGrelha.TableDescriptor.Columns(sNome).MappingName)
+            mGrelha.Refresca()
+        End Sub
+        Public Sub Remove(ByVal sNome As String)
+            Nomes.RemoveAll(Function(n) String.Equals(n, sNome, StringComparison.OrdinalIgnoreCase))
+            mGrelha.Refresca()
+        End Sub
+    End Class
+
+    Public Class GridTableDescriptor
+        Private ReadOnly mGrelha As GridGroupingControl
+        Private mAllowEdit As Boolean = True
+        Private mAllowNew As Boolean = True
+        Private mAllowRemove As Boolean = True
+        Private ReadOnly mAgrupadas As GridNomesColunas
+        Public ReadOnly Property Columns As New GridColumnDescriptorCollection
+        Public ReadOnly Property VisibleColumns As GridNomesColunas
+
+        Friend Sub New(ByVal g As GridGroupingControl)
+            mGrelha = g
+            VisibleColumns = New GridNomesColunas(g)
+            mAgrupadas = New GridNomesColunas(g)
+        End Sub
+
+        Friend Sub Inicia(ByVal dt As DataTable)
+            Columns.Lista.Clear()
+            VisibleColumns.Nomes.Clear()
+            mAgrupadas.Nomes.Clear()
+            If dt Is Nothing Then Exit Sub
+            For Each c As DataColumn In dt.Columns
+                Columns.Lista.Add(New GridColumnDescriptor(mGrelha, c.ColumnName))
+                VisibleColumns.Nomes.Add(c.ColumnName)
+            Next
+        End Sub
+
+        ''' <summary>Setting Nothing clears the grouping.</summary>
+        Public Property GroupedColumns As GridNomesColunas
+            Get
+                Return mAgrupadas
+            End Get
+            Set(value As GridNomesColunas)
+                If value Is Nothing Then mAgrupadas.Nomes.Clear() : mGrelha.Refresca()
+            End Set
+        End Property
+        Public Property AllowEdit As Boolean
+            Get
+                Return mAllowEdit
+            End Get
+            Set(value As Boolean)
+                mAllowEdit = value : mGrelha.Refresca()
+            End Set
+        End Property
+        Public Property AllowNew As Boolean
+            Get
+                Return mAllowNew
+            End Get
+            Set(value As Boolean)
+                mAllowNew = value : mGrelha.Refresca()
+            End Set
+        End Property
+        Public Property AllowRemove As Boolean
+            Get
+                Return mAllowRemove
+            End Get
+            Set(value As Boolean)
+                mAllowRemove = value : mGrelha.Refresca()
+            End Set
+        End Property
+    End Class
+End Namespace
+
+Namespace Syncfusion.GridHelperClasses
+    ''' <summary>Syncfusion's filter bar is not rebuilt: WireGrid does nothing, and so does
+    ''' GridGroupOptions.ShowFilterBar.</summary>
+    Public Class GridDynamicFilter
+        Public Sub WireGrid(ByVal g As Syncfusion.Windows.Forms.Grid.Grouping.GridGroupingControl)
+        End Sub
+    End Class
+End Namespace
