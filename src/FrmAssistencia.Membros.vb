@@ -79,7 +79,6 @@ Partial Public Class FrmAssistencia
         Else
             iEstado = 0
             lb_Estado.Text = "Pendente"
-            cb_Prior.SelectedIndex = 1
             Dtp_DtEntrada.Value = Today
             ActGrelha(Grid_Opera, True, True, True)
             ActGrelhaCampos_Opera(Grid_Opera, oDados.LerOpera(0))
