@@ -173,7 +173,7 @@ Partial Public Class FrmAssistencia
                 Else
                     dtp_DataPrev.Visible = True
                     Tb_DataPrev.Visible = False
-                    dtp_DataPrev.Text = oData.Rows(0)("DataPrevista").ToString
+                    dtp_DataPrev.Value = oData.Rows(0)("DataPrevista")
                 End If
             End If
             If oData.Rows(0)("DataEntrega").ToString = "" Then
@@ -186,7 +186,7 @@ Partial Public Class FrmAssistencia
                 Else
                     dtp_DataEntrega.Visible = True
                     Tb_DataEntrega.Visible = False
-                    dtp_DataEntrega.Text = oData.Rows(0)("DataEntrega").ToString
+                    dtp_DataEntrega.Value = oData.Rows(0)("DataEntrega")
                 End If
             End If
             If oData.Rows(0)("DataTerminada").ToString = "" Then
@@ -199,7 +199,7 @@ Partial Public Class FrmAssistencia
                 Else
                     Dtp_DataTerm.Visible = True
                     Tb_DataTerm.Visible = False
-                    Dtp_DataTerm.Text = oData.Rows(0)("DataTerminada").ToString
+                    Dtp_DataTerm.Value = oData.Rows(0)("DataTerminada")
                 End If
             End If
             If oData.Rows(0)("DataEncerrada").ToString = "" Then
@@ -212,7 +212,7 @@ Partial Public Class FrmAssistencia
                 Else
                     Dtp_DataEnc.Visible = True
                     Tb_DataEnc.Visible = False
-                    Dtp_DataEnc.Text = oData.Rows(0)("DataEncerrada").ToString
+                    Dtp_DataEnc.Value = oData.Rows(0)("DataEncerrada")
                 End If
             End If
             ' Matched against the combo's value member as text. A technician that is not in the

@@ -379,8 +379,14 @@ Partial Public Class FrmAssistencia
     Private Sub Bt_Encerrar_Click(sender As Object, e As EventArgs) Handles Bt_Encerrar.Click
         If cb_Estado.SelectedIndex < 0 Then Exit Sub
         iEstado = cb_Estado.SelectedIndex
+        bAvisaCliente = True
         Bt_Conf_Click(sender, e)
-        AvisaCliente()
+    End Sub
+
+    Private bAvisaCliente As Boolean
+
+    Private Sub FrmAssistencia_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If bAvisaCliente Then AvisaCliente()
     End Sub
 
     ''' <summary>
