@@ -7,6 +7,8 @@ Public Module Apoio
     ''' <summary>Texts of the messages the program showed, and the answers to give them in turn (OK when none).</summary>
     Public ReadOnly Mensagens As New List(Of String)
     Public ReadOnly Respostas As New Queue(Of DialogResult)
+    ''' <summary>Steps to run on a modal window of the program when one with this title opens.</summary>
+    Public ReadOnly AoAbrir As New Dictionary(Of String, Action(Of Form))
     Private WithEvents Relogio As Timer
 
     ''' <summary>A fresh database from stubs/erp.sql, brought to version 7 as the start does.</summary>
@@ -23,6 +25,7 @@ Public Module Apoio
         mySession.User_Id = "admin"
         Mensagens.Clear()
         Respostas.Clear()
+        AoAbrir.Clear()
     End Sub
 
     Public Function Sql(ByVal sSql As String) As DataTable
@@ -44,16 +47,25 @@ Public Module Apoio
                                                   End Try
                                               End Sub)
                             End Sub
+        Responde()
+        f.ShowDialog()
+    End Sub
+
+    Public Sub Responde()
         If Relogio Is Nothing Then
             Relogio = New Timer With {.Interval = 100}
             Relogio.Start()
         End If
-        f.ShowDialog()
     End Sub
 
     ' A message box (Mono's MessageBoxForm) is answered with the next answer; its text is kept.
     Private Sub Relogio_Tick(sender As Object, e As EventArgs) Handles Relogio.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If AoAbrir.ContainsKey(f.Text) AndAlso f.Visible Then
+                Dim passo = AoAbrir(f.Text)
+                AoAbrir.Remove(f.Text)
+                passo(f)
+            End If
             If f.GetType().Name <> "MessageBoxForm" Then Continue For
             Dim sTexto = String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
                 Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f))))
