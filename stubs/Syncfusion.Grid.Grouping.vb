@@ -38,7 +38,7 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
             Controls.Add(Vista)
             AddHandler Vista.DataError, Sub(s, e) e.ThrowException = False
             AddHandler Vista.CellDoubleClick, AddressOf Vista_CellDoubleClick
-            AddHandler Vista.CellFormatting, AddressOf Vista_CellFormatting
+            AddHandler Vista.RowPostPaint, AddressOf Vista_RowPostPaint
         End Sub
 
         Public Shadows Property BorderStyle As BorderStyle
@@ -177,7 +177,6 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                     If Not mGrupos.ContainsKey(k) Then
                         Dim i = Vista.Rows.Add()
                         Vista.Rows(i).Tag = k
-                        Vista.Rows(i).Cells(0).Value = Legenda(k)
                         Vista.Rows(i).DefaultCellStyle.Font = New Font(Vista.Font, FontStyle.Bold)
                         Vista.Rows(i).DefaultCellStyle.BackColor = SystemColors.ControlLight
                         mGrupos(k) = New List(Of DataGridViewRow)
@@ -202,9 +201,13 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                 st.VerticalAlignment.ToString() & st.HorizontalAlignment.ToString()), DataGridViewContentAlignment)
         End Sub
 
-        Private Sub Vista_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs)
-            ' a caption row shows its text across the row, not formatted as the column
-            If e.RowIndex >= 0 AndAlso TypeOf Vista.Rows(e.RowIndex).Tag Is String Then e.FormattingApplied = True
+        ' A group caption is drawn across its row.
+        Private Sub Vista_RowPostPaint(sender As Object, e As DataGridViewRowPostPaintEventArgs)
+            Dim r = Vista.Rows(e.RowIndex)
+            If Not TypeOf r.Tag Is String Then Exit Sub
+            Dim b As New Rectangle(e.RowBounds.Left + Vista.RowHeadersWidth, e.RowBounds.Top, e.RowBounds.Width - Vista.RowHeadersWidth, e.RowBounds.Height - 1)
+            e.Graphics.FillRectangle(SystemBrushes.ControlLight, b)
+            TextRenderer.DrawText(e.Graphics, Legenda(CStr(r.Tag)), r.DefaultCellStyle.Font, b, SystemColors.ControlText, TextFormatFlags.Left Or TextFormatFlags.VerticalCenter)
         End Sub
 
         Private Sub Vista_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)

@@ -245,6 +245,8 @@ Namespace Syncfusion.Windows.Forms.Grid
 
         Protected Overrides Sub OnPrintPage(e As System.Drawing.Printing.PrintPageEventArgs)
             MyBase.OnPrintPage(e)
+            ' page and margin bounds are in hundredths of an inch; Mono's printer graphics draws in points
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then e.Graphics.ScaleTransform(0.72F, 0.72F)
             mPagina += 1
             Dim b = e.MarginBounds
             Dim a As New GridPrintHeaderFooterTemplateArgs With {.Graphics = e.Graphics, .PageNumber = mPagina, .PageCount = mPaginas,
@@ -258,7 +260,7 @@ Namespace Syncfusion.Windows.Forms.Grid
                 Dim y = b.Top + HeaderHeight
                 Dim x As Single = b.Left
                 For i = 0 To cols.Count - 1
-                    e.Graphics.DrawString(cols(i).HeaderText, fb, Brushes.Black, New RectangleF(x, y, larguras(i) * escala, AlturaLinha))
+                    Escreve(e.Graphics, cols(i).HeaderText, fb, x, y, larguras(i) * escala)
                     x += larguras(i) * escala
                 Next
                 y += AlturaLinha
@@ -266,10 +268,10 @@ Namespace Syncfusion.Windows.Forms.Grid
                     Dim l = mLinhas(mLinha)
                     x = b.Left
                     If l.Length = 1 Then
-                        e.Graphics.DrawString(l(0), fb, Brushes.Black, New RectangleF(x, y, b.Width, AlturaLinha))
+                        Escreve(e.Graphics, l(0), fb, x, y, b.Width)
                     Else
                         For i = 0 To cols.Count - 1
-                            e.Graphics.DrawString(l(i), f, Brushes.Black, New RectangleF(x, y, larguras(i) * escala, AlturaLinha))
+                            Escreve(e.Graphics, l(i), f, x, y, larguras(i) * escala)
                             x += larguras(i) * escala
                         Next
                     End If
@@ -280,6 +282,15 @@ Namespace Syncfusion.Windows.Forms.Grid
             a.DrawRectangle = New Rectangle(b.Left, b.Bottom - FooterHeight, b.Width, FooterHeight)
             RaiseEvent DrawGridPrintFooter(Me, a)
             e.HasMorePages = mLinha < mLinhas.Count
+        End Sub
+
+        ' Text cut to its column's width, drawn from a point (Mono's printing drops text laid out in a rectangle).
+        Private Shared Sub Escreve(ByVal g As Graphics, ByVal sTexto As String, ByVal f As Font, ByVal x As Single, ByVal y As Single, ByVal w As Single)
+            Dim t As String = If(sTexto, "")
+            While t.Length > 0 AndAlso g.MeasureString(t, f).Width > w
+                t = t.Substring(0, t.Length - 1)
+            End While
+            g.DrawString(t, f, Brushes.Black, x, y)
         End Sub
     End Class
 End Namespace

@@ -7,8 +7,14 @@ need=""
 command -v mono >/dev/null || need="$need mono-complete"
 command -v xvfb-run >/dev/null || need="$need xvfb xauth"
 command -v mariadbd >/dev/null || need="$need mariadb-server"
+command -v cupsd >/dev/null || need="$need cups"
+[ -x /usr/lib/cups/backend/cups-pdf ] || need="$need printer-driver-cups-pdf"
+command -v pdftotext >/dev/null || need="$need poppler-utils"
 [ -n "$need" ] && { apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null; }
 stubs/mariadb.sh ELBEREN >/dev/null
+# a PDF printer: CUPS-PDF writes what is printed into ~/PDF
+lpstat -r 2>/dev/null | grep -q "is running" || cupsd
+lpstat -p PDF >/dev/null 2>&1 || { lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null; lpadmin -d PDF; }
 mkdir -p .run
 if ! (exec 3<>/dev/tcp/127.0.0.1/2525) 2>/dev/null; then
   python3 -W ignore -u -m smtpd -n -c DebuggingServer 127.0.0.1:2525 > .run/smtp.log 2>&1 &

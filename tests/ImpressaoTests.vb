@@ -1,0 +1,35 @@
+' J5: Imprimir prints the analysis, header and footer included, to the PDF printer (CUPS-PDF).
+Public Class ImpressaoTests
+    <Test> Public Sub FrmAnalise_ImprimeCabecalhoLinhasERodape()
+        NovaBase("t_imprime")
+        Executa("INSERT INTO isi_ELBEREN_Ordem_Cab (NoOrdem, Data, Cliente, Tecnico, Estado) VALUES (1, '2026-12-01', 'C001', 'admin', 0), (2, '2026-12-02', 'C002', 'admin', 1)")
+        Executa("INSERT INTO isi_ELBEREN_Clientes (NoOrdem, Cliente, Nome) VALUES (1, 'C001', 'Ana Sousa'), (2, 'C002', 'Bruno Costa')")
+        Dim sPasta = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim antes = If(IO.Directory.Exists(sPasta), IO.Directory.GetFiles(sPasta, "*.pdf"), New String() {})
+        AoAbrir("Print") = Sub(d) d.DialogResult = DialogResult.OK
+        Dim f As New FrmAnalise With {.inTipo = 2}
+        Abre(f, Sub()
+                    f.dtp_PrData.Value = #12/1/2026#
+                    f.dtp_UltData.Value = #12/2/2026#
+                    f.bt_Atual.PerformClick()
+                    f.bt_Imp.PerformClick()
+                End Sub)
+        Dim sPdf As String = Nothing
+        For i = 1 To 40
+            Threading.Thread.Sleep(500)
+            sPdf = If(IO.Directory.Exists(sPasta), IO.Directory.GetFiles(sPasta, "*.pdf").Except(antes).FirstOrDefault(), Nothing)
+            If sPdf IsNot Nothing AndAlso New IO.FileInfo(sPdf).Length > 0 Then Exit For
+        Next
+        Assert.That(sPdf, [Is].Not.Null, "no PDF in " & sPasta)
+        Threading.Thread.Sleep(1000)
+        Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & sPdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim sTexto = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Assert.That(sTexto, Does.Contain("Assistências por Técnico"))
+        Assert.That(sTexto, Does.Contain("01-12-2026 a 02-12-2026"))
+        Assert.That(sTexto, Does.Contain("Técnico: admin-Administrador - 2 Items"))
+        Assert.That(sTexto, Does.Contain("Bruno Costa"))
+        Assert.That(sTexto, Does.Contain("Pág. 1 de 1"))
+        Assert.That(sTexto, Does.Contain("Data: "))
+    End Sub
+End Class
