@@ -13,7 +13,7 @@ mkdir -p "$RUN"
 SQL="mariadb --socket=$RUN/mysqld.sock -uroot"
 if ! mariadb-admin --socket="$RUN/mysqld.sock" ping >/dev/null 2>&1; then
   [ -d "$RUN/mysql/mysql" ] || mariadb-install-db --user=root --datadir="$RUN/mysql" \
-      --auth-root-authentication-method=normal --skip-test-db >/dev/null
+      --auth-root-authentication-method=normal --skip-test-db >/dev/null 2>&1
   mariadbd --no-defaults --user=root --datadir="$RUN/mysql" --socket="$RUN/mysqld.sock" --port="$PORT" \
       --bind-address=127.0.0.1 --pid-file="$RUN/mysqld.pid" --log-error="$RUN/mysqld.err" \
       --character-set-server=utf8mb4 --collation-server=utf8mb4_general_ci >/dev/null 2>&1 &

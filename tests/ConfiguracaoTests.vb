@@ -88,9 +88,20 @@ Public Class ConfiguracaoTests
 
     ' Ending an order whose client has an e-mail address: Yes tells the client.
     <Test> Public Sub Encerrar_AvisaOClientePorEmail()
-        Dim Ini As New Geral.ini With {.FicheiroIni = mySession.FicheiroIni}
-        Ini.Escrever("SMTP", "Servidor", "127.0.0.1", False) : Ini.Escrever("SMTP", "Porta", "2525", False) : Ini.Escrever("SMTP", "UsaTls", "0", False)
-        Ini.Escrever("EMAIL_Clientes", "Remetente", "oficina@example.com", False) : Ini.Escrever("EMAIL_Clientes", "Assunto", "Assistência", False)
+        ' the SMTP settings through FrmConfigMail, opened from FrmParametros
+        AoAbrir("Configuração do E-Mail") = Sub(m)
+                                                Dim c = CType(m, FrmConfigMail)
+                                                c.Tb_Servidor.Text = "127.0.0.1" : c.Tb_Porta.Text = "2525" : c.Cb_Tls.Checked = False
+                                                c.Bt_Conf.PerformClick()
+                                            End Sub
+        Dim p As New FrmParametros
+        Abre(p, Sub()
+                    p.Bt_EMail.PerformClick()
+                    p.Tb_Remete.Text = "oficina@example.com" : p.Tb_Assunto.Text = "Assistência"
+                    p.Bt_Conf.PerformClick()
+                End Sub)
+        Dim fm As New FrmConfigMail
+        Abre(fm, Sub() Assert.That({fm.Tb_Servidor.Text, fm.Tb_Porta.Text, fm.Cb_Tls.Checked}, [Is].EqualTo({"127.0.0.1", "2525", False})))
         Executa("INSERT INTO isi_ELBEREN_Ordem_Cab (NoOrdem, Data, Equipamento, Cliente, Garantia, Tecnico, Estado, Prioridade, Trabalhos, Avaria, EstadoEquip, LocalEquip, Acessorios, RefCli, Obs) " &
                 "VALUES (77, NOW(), 'NS1', 'C001', 0, 'admin', 0, 1, 'Troca de fonte', '', '', '', '', '', '')")
         Executa("INSERT INTO isi_ELBEREN_Clientes (NoOrdem, Cliente, Nome, eMail) VALUES (77, 'C001', 'Ana Sousa', 'ana@example.com')")
