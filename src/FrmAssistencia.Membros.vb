@@ -186,8 +186,7 @@ Partial Public Class FrmAssistencia
         Coluna(Grid, "Faturar", 60, "Faturar")
         Coluna(Grid, "PCusto", 80, "P.Custo")
         AddHandler dt.RowDeleting, Sub(s, a) AApagar(RegistosAApagar_Ope, a.Row)
-        AddHandler dt.RowChanged, AddressOf Linhas_Changed
-        AddHandler dt.RowDeleted, AddressOf Linhas_Changed
+        SegueTotais(dt)
     End Sub
 
     Private Sub ActGrelhaCampos_Materiais(ByVal Grid As GridGroupingControl, ByVal dt As DataTable)
@@ -206,12 +205,12 @@ Partial Public Class FrmAssistencia
         Coluna(Grid, "DocConsumo", 150, "Doc.Consumo", True)
         Coluna(Grid, "Alterado", 0, "")
         AddHandler dt.RowDeleting, Sub(s, a)
-                                       AApagar(RegistosAApagar_Mat, a.Row)
-                                       ReDim Preserve ConsumosAApagar(UBound(RegistosAApagar_Mat))
-                                       ConsumosAApagar(UBound(ConsumosAApagar)) = TransformaEmString(a.Row("DocConsumo"))
+                                       If AApagar(RegistosAApagar_Mat, a.Row) Then
+                                           ReDim Preserve ConsumosAApagar(UBound(RegistosAApagar_Mat))
+                                           ConsumosAApagar(UBound(ConsumosAApagar)) = TransformaEmString(a.Row("DocConsumo"))
+                                       End If
                                    End Sub
-        AddHandler dt.RowChanged, AddressOf Linhas_Changed
-        AddHandler dt.RowDeleted, AddressOf Linhas_Changed
+        SegueTotais(dt)
     End Sub
 
     Private Sub ActGrelhaCampos_Externo(ByVal Grid As GridGroupingControl, ByVal dt As DataTable)
@@ -226,20 +225,22 @@ Partial Public Class FrmAssistencia
         Coluna(Grid, "ValorCusto", 80, "Valor Custo")
         Coluna(Grid, "Faturar", 60, "Faturar")
         AddHandler dt.RowDeleting, Sub(s, a) AApagar(RegistosAApagar_Ext, a.Row)
-        AddHandler dt.RowChanged, AddressOf Linhas_Changed
-        AddHandler dt.RowDeleted, AddressOf Linhas_Changed
+        SegueTotais(dt)
     End Sub
 
     ''' <summary>A removed line already stored is listed for deletion when the order is saved.</summary>
-    Private Sub AApagar(ByRef vRegistos() As Long, ByVal oLinha As DataRow)
+    Private Function AApagar(ByRef vRegistos() As Long, ByVal oLinha As DataRow) As Boolean
         Dim lId As Long = TransformaEmLong(oLinha("Id"))
-        If lId = 0 Then Exit Sub
+        If lId = 0 Then Return False
         ReDim Preserve vRegistos(UBound(vRegistos) + 1)
         vRegistos(UBound(vRegistos)) = lId
-    End Sub
+        Return True
+    End Function
 
-    Private Sub Linhas_Changed(sender As Object, e As DataRowChangeEventArgs)
-        CalculaTotais()
+    ' The totals follow every change of a line.
+    Private Sub SegueTotais(ByVal dt As DataTable)
+        AddHandler dt.RowChanged, Sub(s, a) CalculaTotais()
+        AddHandler dt.RowDeleted, Sub(s, a) CalculaTotais()
     End Sub
 
     ''' <summary>

@@ -74,7 +74,9 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
             Try
                 Vista.EndEdit()
                 Dim cm = TryCast(BindingContext?(mDados.DefaultView), CurrencyManager)
-                If cm IsNot Nothing Then cm.EndCurrentEdit()
+                ' the add-new row, left untouched, is no record
+                If cm Is Nothing Then Exit Sub
+                If Vista.CurrentRow IsNot Nothing AndAlso Vista.CurrentRow.IsNewRow AndAlso Not Vista.IsCurrentRowDirty Then cm.CancelCurrentEdit() Else cm.EndCurrentEdit()
             Finally
                 mConfirma = False
             End Try

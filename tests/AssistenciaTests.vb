@@ -108,7 +108,11 @@ Public Class AssistenciaTests
         Respostas.Enqueue(DialogResult.Yes)
         Dim f As New FrmAssistencia With {.bNovaOrdem = False, .inNumero = lNumero}
         Abre(f, Sub()
-                    CType(f.Grid_Materiais.DataSource, DataTable).Rows(0).Delete()
+                    Dim dt = CType(f.Grid_Materiais.DataSource, DataTable)
+                    dt.Rows(0).Delete()
+                    ' a line never saved, removed after it, leaves the other's document to delete
+                    Linha(f.Grid_Materiais, "Arm", "A1", "Artigo", "CABO", "Qtd", 1)
+                    dt.Select("Artigo='CABO'")(0).Delete()
                     f.Bt_Conf.PerformClick()
                 End Sub)
         Assert.That(oDados.LerMaterial(lNumero).Rows.Count, [Is].EqualTo(0))
