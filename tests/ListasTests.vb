@@ -28,6 +28,19 @@ Public Class ListasTests
                     Assert.That(f.Grid_Terminadas.Table.Records(0).GetValue("SR"), [Is].EqualTo("Sim"))
                     f.Cb_Estado.SelectedIndex = 0
                     Assert.That(Numeros(f.Grid_Tecnico), [Is].EqualTo({1L}))
+                    ' every menu entry opens its screen
+                    Dim abertos As New List(Of String)
+                    For Each sTitulo In {"Assistência", "Lista de Assistências", "Assistências por Data", "Assistências por Técnico", "Assistências por Estado", "Assistências Venda/Custo", "Parâmetros", "Utilizadores"}
+                        Dim t = sTitulo
+                        AoAbrir(t) = Sub(j)
+                                         abertos.Add(t)
+                                         j.Close()
+                                     End Sub
+                    Next
+                    For Each m As ToolStripMenuItem In {f.Mn_Nova, f.Mn_Lista, f.Mn_Parametros, f.Mn_Utilizadores}.Concat(f.Mn_Analises.DropDownItems.Cast(Of ToolStripMenuItem))
+                        m.PerformClick()
+                    Next
+                    Assert.That(abertos, Has.Count.EqualTo(8))
                 End Sub)
     End Sub
 
