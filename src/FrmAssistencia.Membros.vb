@@ -1,5 +1,4 @@
 Imports isiGcoConnector2022S
-Imports Syncfusion.Windows.Forms.Grid
 Imports Syncfusion.Windows.Forms.Grid.Grouping
 
 ''' <summary>
