@@ -253,8 +253,9 @@ Partial Public Class FrmAssistencia
         dTotalMat = 0
         dTotalExterno = 0
         For Each oGrid In {Grid_Opera, Grid_Materiais}
-            For i = 0 To oGrid.Table.Records.Count - 1
-                Dim r = oGrid.Table.Records(i)
+            Dim oRecords = oGrid.Table.Records
+            For i = 0 To oRecords.Count - 1
+                Dim r = oRecords(i)
                 Dim dQtd As Decimal = TransformaEmDouble(r.GetValue("Qtd"))
                 If TransformaEmDouble(r.GetValue("Faturar")) <> 0 Then
                     dVenda += Math.Round(dQtd * CDec(TransformaEmDouble(r.GetValue("PUnitario"))) * (1 - CDec(TransformaEmDouble(r.GetValue("Desconto"))) / 100), 2)
@@ -263,8 +264,9 @@ Partial Public Class FrmAssistencia
                 If oGrid Is Grid_Opera Then dTotalMao += dCusto Else dTotalMat += dCusto
             Next
         Next
-        For i = 0 To Grid_Externo.Table.Records.Count - 1
-            Dim r = Grid_Externo.Table.Records(i)
+        Dim oExternos = Grid_Externo.Table.Records
+        For i = 0 To oExternos.Count - 1
+            Dim r = oExternos(i)
             If TransformaEmDouble(r.GetValue("Faturar")) <> 0 Then
                 dVenda += CDec(TransformaEmDouble(r.GetValue("Valor")))
                 dTotalExterno += CDec(TransformaEmDouble(r.GetValue("ValorCusto")))
@@ -288,8 +290,9 @@ Partial Public Class FrmAssistencia
 
     ''' <summary>Lists each material line, without a consumption document, that lacks stock.</summary>
     Private Sub TestaStock(ByRef sMsg As String)
-        For i = 0 To Grid_Materiais.Table.Records.Count - 1
-            Dim r = Grid_Materiais.Table.Records(i)
+        Dim oRecords = Grid_Materiais.Table.Records
+        For i = 0 To oRecords.Count - 1
+            Dim r = oRecords(i)
             If IsDBNull(r.GetValue("Artigo")) OrElse TransformaEmString(r.GetValue("DocConsumo")) > "" Then Continue For
             Dim dt As DataTable = oDados.LerArtArm(r.GetValue("Artigo").ToString, r.GetValue("Arm").ToString)
             Dim dStock As Double = If(dt.Rows.Count > 0, TransformaEmDouble(dt.Rows(0)("Stock")), 0)
@@ -400,7 +403,8 @@ Partial Public Class FrmAssistencia
         Dim Ini As New Geral.ini
         Ini.FicheiroIni = mySession.FicheiroIni
         Dim sPara As String = Tb_Mail.Text
-        If Ini.Ler("EMAIL_Clientes", "Para", False) > "" Then sPara = sPara & ";" & Ini.Ler("EMAIL_Clientes", "Para", False)
+        Dim sParaTambem As String = Ini.Ler("EMAIL_Clientes", "Para", False)
+        If sParaTambem > "" Then sPara = sPara & ";" & sParaTambem
         Dim sTexto As String = "Assistência número " & Tb_Numero.Text & "<br>" &
             "Equipamento: " & tb_Equip.Text & " - " & tb_DescrEquip.Text & "<br>" &
             "Trabalhos: " & Replace(TransformaEmString(oData.Rows(0)("Trabalhos")), vbCrLf, "<br>")

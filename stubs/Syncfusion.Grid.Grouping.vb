@@ -121,8 +121,9 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
             Return l
         End Function
 
+        ' The caption of a group, with the count of its records as Refresca laid them out.
         Private Function Legenda(ByVal g As String) As String
-            Dim n = Registos().Where(Function(r) r(TableDescriptor.GroupedColumns(0)).ToString() = g).Count()
+            Dim n = If(mGrupos.ContainsKey(g), mGrupos(g).Count, 0)
             Return TableDescriptor.Columns(TableDescriptor.GroupedColumns(0)).HeaderText & ": " & g & " - " & n & " Items"
         End Function
 
@@ -223,9 +224,7 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                 For Each x In l : x.Visible = b : Next
                 Exit Sub
             End If
-            If Table.CurrentRecord IsNot Nothing Then
-                RaiseEvent TableControlCurrentCellControlDoubleClick(Me, New GridTableControlControlEventArgs(TableControl))
-            End If
+            EscolheActual()
         End Sub
 
         ''' <summary>Raises the double-click of the current record (Enter in a pick list).</summary>
