@@ -161,18 +161,10 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                 Vista.Columns.Add(col)
                 Aplica(c)
             Next
+            AplicaPermissoes()
             If Not bAgrupado Then
-                Dim dv = mDados.DefaultView
-                dv.AllowNew = TableDescriptor.AllowNew
-                dv.AllowDelete = TableDescriptor.AllowRemove
-                Vista.AllowUserToAddRows = TableDescriptor.AllowNew
-                Vista.AllowUserToDeleteRows = TableDescriptor.AllowRemove
-                Vista.ReadOnly = Not TableDescriptor.AllowEdit
-                Vista.DataSource = dv
+                Vista.DataSource = mDados.DefaultView
             Else
-                Vista.AllowUserToAddRows = False
-                Vista.AllowUserToDeleteRows = False
-                Vista.ReadOnly = True
                 If Vista.Columns.Count = 0 Then Exit Sub
                 Dim g = TableDescriptor.GroupedColumns(0)
                 For Each r In Registos()
@@ -189,6 +181,18 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                     mGrupos(k).Add(Vista.Rows(j))
                 Next
             End If
+        End Sub
+
+        ' Adding, removing and editing records, as the descriptor allows; a grouped grid is read-only.
+        Friend Sub AplicaPermissoes()
+            Dim bAgrupado = TableDescriptor.GroupedColumns.Count > 0
+            If mDados IsNot Nothing AndAlso Not bAgrupado Then
+                mDados.DefaultView.AllowNew = TableDescriptor.AllowNew
+                mDados.DefaultView.AllowDelete = TableDescriptor.AllowRemove
+            End If
+            Vista.AllowUserToAddRows = TableDescriptor.AllowNew And Not bAgrupado
+            Vista.AllowUserToDeleteRows = TableDescriptor.AllowRemove And Not bAgrupado
+            Vista.ReadOnly = Not TableDescriptor.AllowEdit Or bAgrupado
         End Sub
 
         ' Width, header, read-only, format and alignment of a shown column.
@@ -455,7 +459,7 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                 Return mAllowEdit
             End Get
             Set(value As Boolean)
-                mAllowEdit = value : mGrelha.Refresca()
+                mAllowEdit = value : mGrelha.AplicaPermissoes()
             End Set
         End Property
         Public Property AllowNew As Boolean
@@ -463,7 +467,7 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                 Return mAllowNew
             End Get
             Set(value As Boolean)
-                mAllowNew = value : mGrelha.Refresca()
+                mAllowNew = value : mGrelha.AplicaPermissoes()
             End Set
         End Property
         Public Property AllowRemove As Boolean
@@ -471,7 +475,7 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                 Return mAllowRemove
             End Get
             Set(value As Boolean)
-                mAllowRemove = value : mGrelha.Refresca()
+                mAllowRemove = value : mGrelha.AplicaPermissoes()
             End Set
         End Property
     End Class
