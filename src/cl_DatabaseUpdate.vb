@@ -31,27 +31,14 @@ Public Class cl_DataBaseUpdate
                 Updatecatalogo(iNovaVersao)
 
 
-            ' Each case runs only the steps listed under it, in that order, and then records
-            ' iNovaVersao as passed in, not a number worked out from the steps.
-            Case 1 ' Já tem as novas tabelas
-                Compatibiliza01()
-                Compatibiliza02()
-                Updatecatalogo(iNovaVersao)
-            Case 2
-                Compatibiliza02()
-                Compatibiliza03()
-                Updatecatalogo(iNovaVersao)
-            Case 3
-                Compatibiliza03()
-                Updatecatalogo(iNovaVersao)
-
-            Case 4
-                Compatibiliza04()
-                Updatecatalogo(iNovaVersao)
-            Case 5
-                Compatibiliza05()
-                Updatecatalogo(iNovaVersao)
-            Case 6
+            ' A version from 1 to 6 runs every step from its own up to Compatibiliza06, in that
+            ' order, and then records iNovaVersao as passed in, not a number worked out from the steps.
+            Case 1 To 6 ' Já tem as novas tabelas
+                If iVersaoActual <= 1 Then Compatibiliza01()
+                If iVersaoActual <= 2 Then Compatibiliza02()
+                If iVersaoActual <= 3 Then Compatibiliza03()
+                If iVersaoActual <= 4 Then Compatibiliza04()
+                If iVersaoActual <= 5 Then Compatibiliza05()
                 Compatibiliza06()
                 Updatecatalogo(iNovaVersao)
 

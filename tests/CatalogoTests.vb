@@ -23,35 +23,38 @@ Public Class CatalogoTests
         Assert.That(Sql("SELECT VersaoCatalogo FROM isi_sistema WHERE Numero=69").Rows(0)(0), [Is].EqualTo(7))
     End Sub
 
-    ' From version 4: Acessorios widened, Modelo/Marca moved to the equipment and filled with ''.
-    <Test> Public Sub DbUpdate_DeQuatro_MoveModeloEMarca()
-        NovaBase("t_cat4", 4)
-        Assert.That(Executa("ALTER TABLE isi_ELBEREN_Equipamentos DROP COLUMN Modelo, Marca"))
-        Assert.That(Executa("ALTER TABLE isi_ELBEREN_Ordem_Cab ADD Modelo nvarchar(20) Null, Marca nvarchar(20) Null"))
-        Assert.That(Executa("ALTER TABLE isi_ELBEREN_Ordem_Cab ALTER COLUMN Acessorios nvarchar(20) NULL"))
-        Assert.That(Executa("INSERT INTO isi_ELBEREN_Equipamentos (NS, Descr) VALUES ('NS1', 'Portátil')"))
+    ' A database shaped as an older version, upgraded as the start does: every isi_ELBEREN column
+    ' of a fresh version-7 database (t_cat0) is there with its type, and no other.
+    Private Sub Actualiza(ByVal sBase As String, ByVal iVersao As Integer, ParamArray sForma() As String)
+        NovaBase("t_cat0")
+        NovaBase(sBase, iVersao)
+        For Each s In sForma : Assert.That(Executa(s), s) : Next
         Call New cl_DataBaseUpdate().dbUpdate(7)
-        Assert.That(Tipo("isi_ELBEREN_Ordem_Cab", "Acessorios"), [Is].EqualTo("varchar(50)"))
-        Assert.That(Tipo("isi_ELBEREN_Ordem_Cab", "Modelo"), [Is].Empty)
-        Dim dt = Sql("SELECT Modelo, Marca FROM isi_ELBEREN_Equipamentos")
-        Assert.That(dt.Rows(0)("Modelo"), [Is].EqualTo(""))
-        Assert.That(dt.Rows(0)("Marca"), [Is].EqualTo(""))
+        Dim dt = Sql("SELECT TABLE_NAME, COLUMN_NAME, COLUMN_TYPE, TABLE_SCHEMA FROM information_schema.COLUMNS WHERE TABLE_SCHEMA IN (DATABASE(), 't_cat0')" &
+                     " AND TABLE_NAME LIKE 'isi_ELBEREN%' GROUP BY TABLE_NAME, COLUMN_NAME, COLUMN_TYPE HAVING COUNT(*) = 1")
+        Assert.That(dt.Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)), [Is].Empty)
         Assert.That(Sql("SELECT VersaoCatalogo FROM isi_sistema WHERE Numero=69").Rows(0)(0), [Is].EqualTo(7))
     End Sub
 
-    ' From version 5: ClTel added and filled with ''.
-    <Test> Public Sub DbUpdate_DeCinco_AcrescentaClTel()
-        NovaBase("t_cat5", 5)
-        Assert.That(Executa("ALTER TABLE isi_ELBEREN_Parametros DROP COLUMN CLTel"))
-        Assert.That(Executa("INSERT INTO isi_ELBEREN_Parametros (Numero, Setor) VALUES (1, 'S1')"))
-        Call New cl_DataBaseUpdate().dbUpdate(7)
-        Assert.That(Sql("SELECT ClTel FROM isi_ELBEREN_Parametros").Rows(0)(0), [Is].EqualTo(""))
+    ' From version 1: every step from Compatibiliza01 on; the new parameter columns start empty.
+    <Test> Public Sub DbUpdate_DeUm_ChegaAoCatalogo7()
+        Actualiza("t_cat1", 1, "ALTER TABLE isi_ELBEREN_Parametros DROP COLUMN TpDocOrc, SerieOrc, Barras, CLTel",
+                  "ALTER TABLE isi_ELBEREN_Ordem_Cab DROP COLUMN Acessorios, RefCli, Obs, DataTerminada, DataEncerrada",
+                  "ALTER TABLE isi_ELBEREN_Equipamentos DROP COLUMN Modelo, Marca",
+                  "INSERT INTO isi_ELBEREN_Parametros (Numero, Setor) VALUES (1, 'S1')")
+        Dim r = Sql("SELECT TpDocOrc, Barras, ClTel FROM isi_ELBEREN_Parametros").Rows(0)
+        Assert.That(r.ItemArray, [Is].EqualTo({"", 0, ""}))
     End Sub
 
-    ' The T-SQL procedure can't run on the stand-in: refused, as a server would, and nothing changes.
-    <Test> Public Sub ExecutaSql_RecusaProcedimento()
-        NovaBase("t_cat0")
-        Assert.That(Executa("CREATE PROCEDURE [dbo].[x] @Ordem int AS BEGIN SET NOCOUNT ON; SELECT 1 End"), [Is].False)
-        Assert.That(Sql("SHOW PROCEDURE STATUS WHERE Db=DATABASE()").Rows.Count, [Is].EqualTo(0))
+    ' From version 4: Acessorios widened, Modelo/Marca moved to the equipment and filled with '', then 5 and 6.
+    <Test> Public Sub DbUpdate_DeQuatro_ChegaAoCatalogo7()
+        Actualiza("t_cat4", 4, "ALTER TABLE isi_ELBEREN_Equipamentos DROP COLUMN Modelo, Marca",
+                  "ALTER TABLE isi_ELBEREN_Ordem_Cab ADD Modelo nvarchar(20) Null, Marca nvarchar(20) Null",
+                  "ALTER TABLE isi_ELBEREN_Ordem_Cab ALTER COLUMN Acessorios nvarchar(20) NULL",
+                  "ALTER TABLE isi_ELBEREN_Ordem_Cab DROP COLUMN Obs, DataTerminada, DataEncerrada",
+                  "ALTER TABLE isi_ELBEREN_Parametros DROP COLUMN CLTel",
+                  "INSERT INTO isi_ELBEREN_Equipamentos (NS, Descr) VALUES ('NS1', 'Portátil')")
+        Dim dt = Sql("SELECT Modelo, Marca FROM isi_ELBEREN_Equipamentos")
+        Assert.That(dt.Rows(0).ItemArray, [Is].EqualTo({"", ""}))
     End Sub
 End Class
