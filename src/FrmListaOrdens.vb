@@ -107,8 +107,8 @@ Public Class FrmListaOrdens
         Dim lnumero As Long
 
         snome = Me.Tb_Cliente.Text
-        ' An empty number box is sent as 0; the KeyPress handler below drops letters, punctuation
-        ' and symbols typed into it.
+        ' An empty number box is sent as 0; the KeyPress handler below drops letters, punctuation,
+        ' symbols and white space typed into it.
         If Me.Tb_Numero.Text = "" Then
             lnumero = 0
         Else
@@ -263,8 +263,8 @@ Public Class FrmListaOrdens
         e.Cancel = False
     End Sub
     Private Sub Tb_Numero_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Tb_Numero.KeyPress
-        ' Digits, control keys such as Backspace, and spaces still get through.
-        If Char.IsPunctuation(e.KeyChar) Or Char.IsLetter(e.KeyChar) Or Char.IsSymbol(e.KeyChar) Then
+        ' Digits and control keys such as Backspace get through.
+        If Char.IsPunctuation(e.KeyChar) Or Char.IsLetter(e.KeyChar) Or Char.IsSymbol(e.KeyChar) Or Char.IsWhiteSpace(e.KeyChar) Then
             e.Handled = True
         End If
     End Sub

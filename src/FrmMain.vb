@@ -69,7 +69,11 @@ Public Class FrmMain
             For Each sData In {"Data", "DataEntrega", "DataPrevista"}
                 If dt.Columns.Contains(sData) Then .TableDescriptor.Columns(sData).Appearance.AnyRecordFieldCell.Format = "dd-MM-yyyy"
             Next
-            .TableDescriptor.Columns("NoOrdem").HeaderText = "Número"
+            ' Headers in words, as FrmListaOrdens shows its own columns.
+            For Each sColuna In {"NoOrdem|Número", "Nome|Nome Cliente", "DataEntrega|Data Entrega", "DataPrevista|Data Prevista", "Tecnico|Técnico", "SR|Sem Reparação"}
+                Dim v = sColuna.Split("|"c)
+                If dt.Columns.Contains(v(0)) Then .TableDescriptor.Columns(v(0)).HeaderText = v(1)
+            Next
             .TableDescriptor.Columns("Nome").Width = 250
             If dt.Columns.Contains("CodEstado") Then .TableDescriptor.VisibleColumns.Remove("CodEstado")
         End With

@@ -102,34 +102,35 @@ Public Class FrmParametros
                 Me.Cb_Barras.Checked = False
             End If
 
-            ' The e-mail fields and printer lists are only filled here, when row 1 exists.
-            Dim Ini As New Geral.ini
-            Ini.FicheiroIni = mySession.FicheiroIni
-            Me.Tb_Para.Text = Ini.Ler("EMAIL_Clientes", "Para", False)
-            Me.Tb_Assunto.Text = Ini.Ler("EMAIL_Clientes", "Assunto", False)
-            Me.Tb_CC.Text = Ini.Ler("EMAIL_Clientes", "CC", False)
-            Me.Tb_BCC.Text = Ini.Ler("EMAIL_Clientes", "BCC", False)
-            Me.Tb_Remete.Text = Ini.Ler("EMAIL_Clientes", "Remetente", False)
-
-            Dim myImprList As String
-            Dim myPrintDoc As New System.Drawing.Printing.PrintDocument
-            ' The lists must be filled before Text is set so the saved printer name can be
-            ' selected.
-            For Each myImprList In System.Drawing.Printing.PrinterSettings.InstalledPrinters
-                cb_Impr.Items.Add(myImprList)
-            Next
-
-            Me.cb_Impr.Text = Ini.Ler("ETQ", "Impressora Etiquetas", False)
-
-            For Each myImprList In System.Drawing.Printing.PrinterSettings.InstalledPrinters
-                Cb_ImprA4.Items.Add(myImprList)
-            Next
-
-            Me.Cb_ImprA4.Text = Ini.Ler("A4", "Impressora A4", False)
             rsMode = RsTipo.UpdateRecord
         Else
             rsMode = RsTipo.NewRecord
         End If
+
+        ' The e-mail fields and printer lists are filled whether or not row 1 exists.
+        Dim Ini As New Geral.ini
+        Ini.FicheiroIni = mySession.FicheiroIni
+        Me.Tb_Para.Text = Ini.Ler("EMAIL_Clientes", "Para", False)
+        Me.Tb_Assunto.Text = Ini.Ler("EMAIL_Clientes", "Assunto", False)
+        Me.Tb_CC.Text = Ini.Ler("EMAIL_Clientes", "CC", False)
+        Me.Tb_BCC.Text = Ini.Ler("EMAIL_Clientes", "BCC", False)
+        Me.Tb_Remete.Text = Ini.Ler("EMAIL_Clientes", "Remetente", False)
+
+        Dim myImprList As String
+        Dim myPrintDoc As New System.Drawing.Printing.PrintDocument
+        ' The lists must be filled before Text is set so the saved printer name can be
+        ' selected.
+        For Each myImprList In System.Drawing.Printing.PrinterSettings.InstalledPrinters
+            cb_Impr.Items.Add(myImprList)
+        Next
+
+        Me.cb_Impr.Text = Ini.Ler("ETQ", "Impressora Etiquetas", False)
+
+        For Each myImprList In System.Drawing.Printing.PrinterSettings.InstalledPrinters
+            Cb_ImprA4.Items.Add(myImprList)
+        Next
+
+        Me.Cb_ImprA4.Text = Ini.Ler("A4", "Impressora A4", False)
     End Sub
 
     Private Sub Bt_Conf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bt_Conf.Click

@@ -32,6 +32,17 @@ Public Class ConfiguracaoTests
         Assert.That(New Cl_Dados().LerParametros(1).Rows.Count, [Is].EqualTo(0))
     End Sub
 
+    ' J6: with no parameter row yet, the e-mail fields come from ELBEREN.ini and the printer lists are filled.
+    <Test> Public Sub FrmParametros_SemLinhaMostraOIniEAsImpressoras()
+        Call New Geral.ini With {.FicheiroIni = mySession.FicheiroIni}.Escrever("EMAIL_Clientes", "Assunto", "Assistência", False)
+        Dim f As New FrmParametros
+        Abre(f, Sub()
+                    Assert.That(f.Tb_Assunto.Text, [Is].EqualTo("Assistência"))
+                    Assert.That(f.cb_Impr.Items, Has.Member("PDF"))
+                    Assert.That(f.Cb_ImprA4.Items, Has.Member("PDF"))
+                End Sub)
+    End Sub
+
     <Test> Public Sub FrmUtilizadores_CriaAlteraEApaga()
         Dim f As New FrmUtilizadores
         Abre(f, Sub()

@@ -62,6 +62,19 @@ Public Class ListasTests
                 End Sub)
     End Sub
 
+    ' J3: a space typed into Número is refused, as a letter is, so Carregar gets a number.
+    <Test> Public Sub FrmListaOrdens_NumeroRecusaEspacos()
+        Dim f As New FrmListaOrdens
+        Abre(f, Sub()
+                    For Each c In "1 2"
+                        Dim a As New KeyPressEventArgs(c)
+                        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.Tb_Numero, {a})
+                        If Not a.Handled Then f.Tb_Numero.AppendText(c)
+                    Next
+                    Assert.That(f.Tb_Numero.Text, [Is].EqualTo("12"))
+                End Sub)
+    End Sub
+
     Private Function Analise(ByVal iTipo As Short, ByVal passos As Action(Of FrmAnalise)) As FrmAnalise
         Dim f As New FrmAnalise With {.inTipo = iTipo}
         Abre(f, Sub()
