@@ -43,8 +43,8 @@ Partial Public Class FrmAssistencia
                     ' customers.
                     Tb_NIF.Text = NIFCF
 
-                    ' Leaving here skips the reset of bValidar at the end of the sub, so the flag
-                    ' stays True and the next Validating of this box runs the lookup again.
+                    ' Leaving here skips the reset at the end of the sub, so the flag is cleared here.
+                    bValidar = False
                     Exit Sub
                 End If
 
@@ -118,8 +118,7 @@ Partial Public Class FrmAssistencia
                 End If
             End If
         End If
-        ' Reached on every path except the walk-in customer one. The next Validating does nothing
-        ' until bValidar is set to True again.
+        ' The next Validating does nothing until bValidar is set to True again.
         bValidar = False
     End Sub
 
@@ -162,7 +161,8 @@ Partial Public Class FrmAssistencia
             Tb_Acess.Text = oData.Rows(0)("Acessorios")
             Tb_RefCli.Text = oData.Rows(0)("RefCli")
             ' An empty value or the picker's MinDate both mean no date. The text box is shown in
-            ' place of the picker, and the picker value is left unchanged.
+            ' place of the picker, and the picker value is left unchanged. A stored date ticks the
+            ' picker, so that saving keeps it.
             If oData.Rows(0)("DataPrevista").ToString = "" Then
                 dtp_DataPrev.Visible = False
                 Tb_DataPrev.Visible = True
@@ -174,6 +174,7 @@ Partial Public Class FrmAssistencia
                     dtp_DataPrev.Visible = True
                     Tb_DataPrev.Visible = False
                     dtp_DataPrev.Value = oData.Rows(0)("DataPrevista")
+                    dtp_DataPrev.Checked = True
                 End If
             End If
             If oData.Rows(0)("DataEntrega").ToString = "" Then
@@ -187,6 +188,7 @@ Partial Public Class FrmAssistencia
                     dtp_DataEntrega.Visible = True
                     Tb_DataEntrega.Visible = False
                     dtp_DataEntrega.Value = oData.Rows(0)("DataEntrega")
+                    dtp_DataEntrega.Checked = True
                 End If
             End If
             If oData.Rows(0)("DataTerminada").ToString = "" Then
@@ -200,6 +202,7 @@ Partial Public Class FrmAssistencia
                     Dtp_DataTerm.Visible = True
                     Tb_DataTerm.Visible = False
                     Dtp_DataTerm.Value = oData.Rows(0)("DataTerminada")
+                    Dtp_DataTerm.Checked = True
                 End If
             End If
             If oData.Rows(0)("DataEncerrada").ToString = "" Then
@@ -213,6 +216,7 @@ Partial Public Class FrmAssistencia
                     Dtp_DataEnc.Visible = True
                     Tb_DataEnc.Visible = False
                     Dtp_DataEnc.Value = oData.Rows(0)("DataEncerrada")
+                    Dtp_DataEnc.Checked = True
                 End If
             End If
             ' Matched against the combo's value member as text. A technician that is not in the

@@ -248,12 +248,14 @@ Partial Public Class FrmAssistencia
     ''' outside service sells Valor and costs ValorCusto when Faturar.
     ''' </summary>
     Private Sub CalculaTotais()
+        ' Reading the records ends a line being edited, which runs CalculaTotais for that change
+        ' first; so they are all read before the totals start.
+        Dim oOpera = Grid_Opera.Table.Records, oMateriais = Grid_Materiais.Table.Records, oExternos = Grid_Externo.Table.Records
         Dim dVenda As Decimal = 0
         dTotalMao = 0
         dTotalMat = 0
         dTotalExterno = 0
-        For Each oGrid In {Grid_Opera, Grid_Materiais}
-            Dim oRecords = oGrid.Table.Records
+        For Each oRecords In {oOpera, oMateriais}
             For i = 0 To oRecords.Count - 1
                 Dim r = oRecords(i)
                 Dim dQtd As Decimal = TransformaEmDouble(r.GetValue("Qtd"))
@@ -261,10 +263,9 @@ Partial Public Class FrmAssistencia
                     dVenda += Math.Round(dQtd * CDec(TransformaEmDouble(r.GetValue("PUnitario"))) * (1 - CDec(TransformaEmDouble(r.GetValue("Desconto"))) / 100), 2)
                 End If
                 Dim dCusto As Decimal = Math.Round(dQtd * CDec(TransformaEmDouble(r.GetValue("PCusto"))), 2)
-                If oGrid Is Grid_Opera Then dTotalMao += dCusto Else dTotalMat += dCusto
+                If oRecords Is oOpera Then dTotalMao += dCusto Else dTotalMat += dCusto
             Next
         Next
-        Dim oExternos = Grid_Externo.Table.Records
         For i = 0 To oExternos.Count - 1
             Dim r = oExternos(i)
             If TransformaEmDouble(r.GetValue("Faturar")) <> 0 Then
@@ -373,6 +374,13 @@ Partial Public Class FrmAssistencia
     Private Sub bt_Anular_Click(sender As Object, e As EventArgs) Handles bt_Anular.Click
         If bNovaOrdem Or Tb_Numero.Text = "" Then Exit Sub
         If MsgBox("Confirma a anulação da Assistência? ", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Assistências") = MsgBoxResult.Yes Then
+            ' The order's lines go with it, all or none.
+            Dim lNumero As Long = TransformaEmLong(Tb_Numero.Text)
+            Dim oWhere As New List(Of String)
+            For Each r As DataRow In oDados.LerOpera(lNumero).Rows : oDados.PreparaApagarLinhaOpera(TransformaEmLong(r("Id")), oWhere) : Next
+            For Each r As DataRow In oDados.LerMaterial(lNumero).Rows : oDados.PreparaApagarLinhaMat(TransformaEmLong(r("Id")), oWhere) : Next
+            For Each r As DataRow In oDados.LerServExterno(lNumero).Rows : oDados.PreparaApagarLinhaExt(TransformaEmLong(r("Id")), oWhere) : Next
+            oDados.GravaemTransacao(oWhere)
             oDados.AnulaAssistencia(TransformaEmLong(Tb_Numero.Text))
             oDados.AnulaCliente_ATI(TransformaEmLong(Tb_Numero.Text))
             bt_sair_Click(sender, e)

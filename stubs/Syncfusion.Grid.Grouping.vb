@@ -1,6 +1,8 @@
 ' Stand-in for Syncfusion's GridGroupingControl (paid, not to be had here): a DataGridView that
-' binds a DataTable, lays out its columns by the descriptors, and shows one caption row per value
-' of a grouped column, with the records under it. Designer-only looks are accepted and ignored.
+' shows a DataTable's rows, lays out its columns by the descriptors, and shows one caption row per
+' value of a grouped column, with the records under it. The rows are not data-bound (Mono's
+' DataGridView adds blank records through a bound add-new row): what the user types, adds and
+' removes is written to the table here. Designer-only looks are accepted and ignored.
 Imports Syncfusion.Windows.Forms.Grid
 
 Namespace Syncfusion.Windows.Forms.Grid.Grouping
@@ -10,7 +12,7 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
 
         Friend ReadOnly Vista As New DataGridView With {.Dock = DockStyle.Fill, .AutoGenerateColumns = False,
             .AllowUserToResizeRows = False, .RowHeadersWidth = 24, .MultiSelect = False,
-            .SelectionMode = DataGridViewSelectionMode.CellSelect, .BackgroundColor = SystemColors.Control}
+            .SelectionMode = DataGridViewSelectionMode.RowHeaderSelect, .BackgroundColor = SystemColors.Control}
         Private mDados As DataTable
         Private mGrupos As New Dictionary(Of String, List(Of DataGridViewRow))
         Public ReadOnly Property TableDescriptor As New GridTableDescriptor(Me)
@@ -39,6 +41,11 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
             AddHandler Vista.DataError, Sub(s, e) e.ThrowException = False
             AddHandler Vista.CellDoubleClick, AddressOf Vista_CellDoubleClick
             AddHandler Vista.RowPostPaint, AddressOf Vista_RowPostPaint
+            AddHandler Vista.CellValueChanged, AddressOf Vista_CellValueChanged
+            AddHandler Vista.KeyDown, AddressOf Vista_KeyDown
+            AddHandler Vista.EditingControlShowing, AddressOf Vista_EditingControlShowing
+            AddHandler Vista.RowLeave, AddressOf Vista_RowLeave
+            AddHandler Vista.Leave, AddressOf Vista_RowLeave
         End Sub
 
         Public Shadows Property BorderStyle As BorderStyle
@@ -55,9 +62,17 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                 Return mDados
             End Get
             Set(value As Object)
+                If mDados IsNot Nothing Then
+                    RemoveHandler mDados.RowChanged, AddressOf Dados_Mudaram
+                    RemoveHandler mDados.RowDeleted, AddressOf Dados_Mudaram
+                End If
                 mDados = TryCast(value, DataTable)
                 TableDescriptor.Inicia(mDados)
                 Refresca()
+                If mDados IsNot Nothing Then
+                    AddHandler mDados.RowChanged, AddressOf Dados_Mudaram
+                    AddHandler mDados.RowDeleted, AddressOf Dados_Mudaram
+                End If
             End Set
         End Property
 
@@ -67,19 +82,79 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
         End Sub
 
         Private mConfirma As Boolean
-        ' Commits the cell and the row being edited, so the records hold what is typed.
+        ' Commits the cell being edited, so the records hold what is typed.
         Friend Sub Confirma()
             If mConfirma OrElse mDados Is Nothing OrElse TableDescriptor.GroupedColumns.Count > 0 Then Exit Sub
             mConfirma = True
             Try
                 Vista.EndEdit()
-                Dim cm = TryCast(BindingContext?(mDados.DefaultView), CurrencyManager)
-                ' the add-new row, left untouched, is no record
-                If cm Is Nothing Then Exit Sub
-                If Vista.CurrentRow IsNot Nothing AndAlso Vista.CurrentRow.IsNewRow AndAlso Not Vista.IsCurrentRowDirty Then cm.CancelCurrentEdit() Else cm.EndCurrentEdit()
             Finally
                 mConfirma = False
             End Try
+        End Sub
+
+        ' True while the grid itself writes to the table, which then needs no new rows.
+        Private mEscreve As Boolean
+
+        ' A change to the table made by the program shows in the grid.
+        Private Sub Dados_Mudaram(sender As Object, e As DataRowChangeEventArgs)
+            If Not mEscreve Then Refresca()
+        End Sub
+
+        ' A typed cell goes to its record; the add-new row becomes a record with its first value.
+        Private Sub Vista_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
+            If mEscreve OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse TypeOf Vista.Rows(e.RowIndex).Tag Is String Then Exit Sub
+            Dim l = Vista.Rows(e.RowIndex)
+            Dim sCampo = Vista.Columns(e.ColumnIndex).Name
+            Dim v = If(l.Cells(e.ColumnIndex).Value, DBNull.Value)
+            mEscreve = True
+            Try
+                Dim r = TryCast(l.Tag, DataRowView)
+                If r Is Nothing Then
+                    If IsDBNull(v) Then Exit Sub
+                    Dim nova = mDados.NewRow()
+                    nova(sCampo) = v
+                    mDados.Rows.Add(nova)
+                    l.Tag = mDados.DefaultView.Cast(Of DataRowView).First(Function(x) x.Row Is nova)
+                Else
+                    r.Row(sCampo) = v
+                End If
+            Catch ex As Exception
+                ' a value the column can't hold is not kept
+                l.Cells(e.ColumnIndex).Value = If(l.Tag Is Nothing, DBNull.Value, CType(l.Tag, DataRowView)(sCampo))
+            Finally
+                mEscreve = False
+            End Try
+        End Sub
+
+        ' Delete removes the records of the rows selected by their headers.
+        Private Sub Vista_KeyDown(sender As Object, e As KeyEventArgs)
+            If e.KeyCode <> Keys.Delete OrElse Not Vista.AllowUserToDeleteRows OrElse Vista.IsCurrentCellInEditMode Then Exit Sub
+            mEscreve = True
+            Try
+                For Each l As DataGridViewRow In Vista.SelectedRows
+                    If TypeOf l.Tag Is DataRowView Then CType(l.Tag, DataRowView).Row.Delete()
+                Next
+            Finally
+                mEscreve = False
+            End Try
+        End Sub
+
+        ' A row the user left without typing in it is no record: it goes once the grid is done moving.
+        Private Sub Vista_RowLeave(sender As Object, e As EventArgs)
+            If Not Vista.IsHandleCreated Then Exit Sub
+            Vista.BeginInvoke(Sub()
+                                  For i = Vista.Rows.Count - 1 To 0 Step -1
+                                      Dim l = Vista.Rows(i)
+                                      If l.Tag Is Nothing AndAlso Not l.IsNewRow AndAlso l IsNot Vista.CurrentRow Then Vista.Rows.RemoveAt(i)
+                                  Next
+                              End Sub)
+        End Sub
+
+        ' A list cell with no value starts with no item chosen.
+        Private Sub Vista_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs)
+            Dim cb = TryCast(e.Control, ComboBox)
+            If cb IsNot Nothing AndAlso IsDBNull(If(Vista.CurrentCell.Value, DBNull.Value)) Then cb.SelectedIndex = -1
         End Sub
 
         Friend Function ColunasVisiveis() As List(Of GridColumnDescriptor)
@@ -89,7 +164,7 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
         ' The records, in group order when grouped.
         Friend Function Registos() As List(Of DataRowView)
             If mDados Is Nothing Then Return New List(Of DataRowView)
-            Dim l = mDados.DefaultView.Cast(Of DataRowView).Where(Function(r) Not r.IsNew).ToList()
+            Dim l = mDados.DefaultView.Cast(Of DataRowView).ToList()
             If TableDescriptor.GroupedColumns.Count > 0 Then
                 Dim g = TableDescriptor.GroupedColumns(0)
                 l = l.OrderBy(Function(r) r(g).ToString(), StringComparer.CurrentCulture).ToList()
@@ -137,7 +212,6 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
 
         ' Rebuilds the columns and rows from the descriptors.
         Friend Sub Refresca()
-            Vista.DataSource = Nothing
             Vista.Rows.Clear()
             Vista.Columns.Clear()
             mGrupos.Clear()
@@ -153,23 +227,20 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                 ElseIf mDados.Columns(c.MappingName).DataType Is GetType(Boolean) Then
                     col = New DataGridViewCheckBoxColumn
                 Else
-                    col = New DataGridViewTextBoxColumn
+                    col = New DataGridViewTextBoxColumn With {.ValueType = mDados.Columns(c.MappingName).DataType}
                 End If
                 col.Name = c.MappingName
-                If Not bAgrupado Then col.DataPropertyName = c.MappingName
                 col.SortMode = DataGridViewColumnSortMode.NotSortable
                 Vista.Columns.Add(col)
                 Aplica(c)
             Next
             AplicaPermissoes()
-            If Not bAgrupado Then
-                Vista.DataSource = mDados.DefaultView
-            Else
-                If Vista.Columns.Count = 0 Then Exit Sub
-                Dim g = TableDescriptor.GroupedColumns(0)
+            If Vista.Columns.Count = 0 Then Exit Sub
+            mEscreve = True
+            Try
                 For Each r In Registos()
-                    Dim k = r(g).ToString()
-                    If Not mGrupos.ContainsKey(k) Then
+                    Dim k = If(bAgrupado, r(TableDescriptor.GroupedColumns(0)).ToString(), "")
+                    If bAgrupado AndAlso Not mGrupos.ContainsKey(k) Then
                         Dim i = Vista.Rows.Add()
                         Vista.Rows(i).Tag = k
                         Vista.Rows(i).DefaultCellStyle.Font = New Font(Vista.Font, FontStyle.Bold)
@@ -178,18 +249,16 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                     End If
                     Dim j = Vista.Rows.Add(Vista.Columns.Cast(Of DataGridViewColumn).Select(Function(c) r(c.Name)).ToArray())
                     Vista.Rows(j).Tag = r
-                    mGrupos(k).Add(Vista.Rows(j))
+                    If bAgrupado Then mGrupos(k).Add(Vista.Rows(j))
                 Next
-            End If
+            Finally
+                mEscreve = False
+            End Try
         End Sub
 
         ' Adding, removing and editing records, as the descriptor allows; a grouped grid is read-only.
         Friend Sub AplicaPermissoes()
             Dim bAgrupado = TableDescriptor.GroupedColumns.Count > 0
-            If mDados IsNot Nothing AndAlso Not bAgrupado Then
-                mDados.DefaultView.AllowNew = TableDescriptor.AllowNew
-                mDados.DefaultView.AllowDelete = TableDescriptor.AllowRemove
-            End If
             Vista.AllowUserToAddRows = TableDescriptor.AllowNew And Not bAgrupado
             Vista.AllowUserToDeleteRows = TableDescriptor.AllowRemove And Not bAgrupado
             Vista.ReadOnly = Not TableDescriptor.AllowEdit Or bAgrupado

@@ -129,13 +129,64 @@ Public Class AssistenciaTests
         Assert.That(oDados.LerOrdens(5, "2000-01-01", "2099-01-01", 0, "", "", "", "", "", "").Rows.Count, [Is].EqualTo(1))
     End Sub
 
-    <Test> Public Sub Anular_ApagaAOrdem()
+    <Test> Public Sub Anular_ApagaAOrdemEAsLinhas()
         Dim lNumero = NovaOrdem()
         Respostas.Enqueue(DialogResult.Yes)
         Dim f As New FrmAssistencia With {.bNovaOrdem = False, .inNumero = lNumero}
         Abre(f, Sub() f.bt_Anular.PerformClick())
         Assert.That(oDados.LerOrdemCab(lNumero).Rows.Count, [Is].EqualTo(0))
         Assert.That(oDados.LerCliente_ATI(lNumero).Rows.Count, [Is].EqualTo(0))
+        Assert.That(oDados.LerOpera(lNumero).Rows.Count + oDados.LerMaterial(lNumero).Rows.Count + oDados.LerServExterno(lNumero).Rows.Count, [Is].EqualTo(0))
+    End Sub
+
+    Private Function Vista(ByVal g As Syncfusion.Windows.Forms.Grid.Grouping.GridGroupingControl) As DataGridView
+        Return CType(g.Controls(0), DataGridView)
+    End Function
+
+    Private Sub Evento(ByVal c As Control, ByVal sMetodo As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(sMetodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
+    ' A cost still being typed when another line changes counts once in the totals.
+    <Test> Public Sub Totais_ContamUmaVezACelulaEmEdicao()
+        Dim f As New FrmAssistencia With {.bNovaOrdem = True, .inNumero = 0}
+        Abre(f, Sub()
+                    Linha(f.Grid_Materiais, "Arm", "A1", "Artigo", "CABO", "Qtd", 1, "PUnitario", 100, "Desconto", 0, "Faturar", True, "PCusto", 60)
+                    f.Painel.SelectedTab = f.TabPageAdv2
+                    Dim v = Vista(f.Grid_Materiais)
+                    v.Focus()
+                    v.CurrentCell = v.Rows(0).Cells("PCusto")
+                    v.BeginEdit(True)
+                    v.EditingControl.Text = "120"
+                    Linha(f.Grid_Externo, "Fornec", "F001", "Descritor", "DESL", "Valor", 30, "ValorCusto", 20, "Faturar", True)
+                    Assert.That({f.Tb_Mat.Text, f.Tb_SerExterno.Text, f.Tb_TotalCusto.Text}.Select(Function(t) Decimal.Parse(t)), [Is].EqualTo({120D, 20D, 140D}))
+                End Sub)
+    End Sub
+
+    ' A line picked by its row header and removed with Delete is deleted on saving.
+    <Test> Public Sub LinhaApagadaNaGrelha_ApagaSeAoGravar()
+        Dim lNumero = NovaOrdem()
+        Dim f As New FrmAssistencia With {.bNovaOrdem = False, .inNumero = lNumero}
+        Abre(f, Sub()
+                    Dim v = Vista(f.Grid_Opera)
+                    v.Focus()
+                    Dim b = v.GetRowDisplayRectangle(0, False)
+                    Evento(v, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, b.Top + b.Height \ 2, 0))
+                    Evento(v, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+                    Assert.That(f.Grid_Opera.Table.Records.Count, [Is].EqualTo(0))
+                    f.Bt_Conf.PerformClick()
+                End Sub)
+        Assert.That(oDados.LerOpera(lNumero).Rows.Count, [Is].EqualTo(0))
+    End Sub
+
+    ' A reopened order saved unchanged keeps its dates.
+    <Test> Public Sub OrdemReaberta_GuardaAsDatas()
+        Dim lNumero = NovaOrdem()
+        Executa("UPDATE isi_ELBEREN_Ordem_Cab SET DataPrevista='2026-12-20', DataEntrega='2026-12-22' WHERE NoOrdem=" & lNumero)
+        Dim f As New FrmAssistencia With {.bNovaOrdem = False, .inNumero = lNumero}
+        Abre(f, Sub() f.Bt_Conf.PerformClick())
+        Dim cab = oDados.LerOrdemCab(lNumero).Rows(0)
+        Assert.That({cab("DataPrevista"), cab("DataEntrega")}, [Is].EqualTo({#12/20/2026#, #12/22/2026#}))
     End Sub
 
     <Test> Public Sub NIFInvalidoETecnicoVazio_SaoRecusados()
