@@ -82,9 +82,9 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
         End Sub
 
         Private mConfirma As Boolean
-        ' Commits the cell being edited, so the records hold what is typed.
+        ' Commits the cell being edited, so the records hold what is typed (unless it is being written now).
         Friend Sub Confirma()
-            If mConfirma OrElse mDados Is Nothing OrElse TableDescriptor.GroupedColumns.Count > 0 Then Exit Sub
+            If mConfirma OrElse mEscreve OrElse mDados Is Nothing OrElse TableDescriptor.GroupedColumns.Count > 0 Then Exit Sub
             mConfirma = True
             Try
                 Vista.EndEdit()
@@ -101,27 +101,40 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
             If Not mEscreve Then Refresca()
         End Sub
 
-        ' A typed cell goes to its record; the add-new row becomes a record with its first value.
+        ' A typed cell goes to its record. Mono hands back the add-new row's values only once it is a
+        ' real row, so that row is written when the grid is done with the cell.
         Private Sub Vista_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
             If mEscreve OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse TypeOf Vista.Rows(e.RowIndex).Tag Is String Then Exit Sub
             Dim l = Vista.Rows(e.RowIndex)
-            Dim sCampo = Vista.Columns(e.ColumnIndex).Name
-            Dim v = If(l.Cells(e.ColumnIndex).Value, DBNull.Value)
+            If l.IsNewRow Then Vista.BeginInvoke(Sub() Escreve(l, e.ColumnIndex)) Else Escreve(l, e.ColumnIndex)
+        End Sub
+
+        ' A row with no record becomes one with the values typed in it; one left blank adds nothing.
+        Private Sub Escreve(ByVal l As DataGridViewRow, ByVal iColuna As Integer)
+            If l.Index < 0 OrElse l.IsNewRow Then Exit Sub
             mEscreve = True
             Try
                 Dim r = TryCast(l.Tag, DataRowView)
-                If r Is Nothing Then
-                    If IsDBNull(v) Then Exit Sub
-                    Dim nova = mDados.NewRow()
-                    nova(sCampo) = v
-                    mDados.Rows.Add(nova)
-                    l.Tag = mDados.DefaultView.Cast(Of DataRowView).First(Function(x) x.Row Is nova)
-                Else
-                    r.Row(sCampo) = v
+                If r IsNot Nothing Then
+                    Dim c = l.Cells(iColuna)
+                    Try
+                        r.Row(c.OwningColumn.Name) = If(c.Value, DBNull.Value)
+                    Catch ex As Exception
+                        ' a value the column can't hold is not kept
+                        c.Value = r(c.OwningColumn.Name)
+                    End Try
+                    Exit Sub
                 End If
-            Catch ex As Exception
-                ' a value the column can't hold is not kept
-                l.Cells(e.ColumnIndex).Value = If(l.Tag Is Nothing, DBNull.Value, CType(l.Tag, DataRowView)(sCampo))
+                Dim nova = mDados.NewRow()
+                Dim bValores = False
+                For Each c As DataGridViewCell In l.Cells
+                    If c.Value Is Nothing OrElse IsDBNull(c.Value) Then Continue For
+                    nova(c.OwningColumn.Name) = c.Value
+                    bValores = True
+                Next
+                If Not bValores Then Exit Sub
+                mDados.Rows.Add(nova)
+                l.Tag = mDados.DefaultView.Cast(Of DataRowView).First(Function(x) x.Row Is nova)
             Finally
                 mEscreve = False
             End Try
