@@ -381,8 +381,8 @@ Partial Public Class FrmAssistencia
             For Each r As DataRow In oDados.LerMaterial(lNumero).Rows : oDados.PreparaApagarLinhaMat(TransformaEmLong(r("Id")), oWhere) : Next
             For Each r As DataRow In oDados.LerServExterno(lNumero).Rows : oDados.PreparaApagarLinhaExt(TransformaEmLong(r("Id")), oWhere) : Next
             oDados.GravaemTransacao(oWhere)
-            oDados.AnulaAssistencia(TransformaEmLong(Tb_Numero.Text))
-            oDados.AnulaCliente_ATI(TransformaEmLong(Tb_Numero.Text))
+            oDados.AnulaAssistencia(lNumero)
+            oDados.AnulaCliente_ATI(lNumero)
             bt_sair_Click(sender, e)
         End If
     End Sub

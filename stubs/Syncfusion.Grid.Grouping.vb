@@ -104,7 +104,7 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
         ' A typed cell goes to its record. Mono hands back the add-new row's values only once it is a
         ' real row, so that row is written when the grid is done with the cell.
         Private Sub Vista_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
-            If mEscreve OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse TypeOf Vista.Rows(e.RowIndex).Tag Is String Then Exit Sub
+            If mEscreve OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
             Dim l = Vista.Rows(e.RowIndex)
             If l.IsNewRow Then Vista.BeginInvoke(Sub() Escreve(l, e.ColumnIndex)) Else Escreve(l, e.ColumnIndex)
         End Sub

@@ -70,8 +70,8 @@ Namespace Syncfusion.Grouping
             Get
                 Dim r = Grelha.Vista.CurrentRow
                 If r Is Nothing Then Return Nothing
-                Dim l = TryCast(If(r.Tag, r.DataBoundItem), DataRowView)
-                If l Is Nothing OrElse l.IsNew Then Return Nothing
+                Dim l = TryCast(r.Tag, DataRowView)
+                If l Is Nothing Then Return Nothing
                 Return New Record(l)
             End Get
         End Property

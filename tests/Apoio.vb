@@ -51,6 +51,11 @@ Public Module Apoio
         f.ShowDialog()
     End Sub
 
+    ''' <summary>Raises a control's protected On... event method, as Windows Forms does for input.</summary>
+    Public Sub Evento(ByVal c As Control, ByVal sMetodo As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(sMetodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
     Public Sub Responde()
         If Relogio Is Nothing Then
             Relogio = New Timer With {.Interval = 100}

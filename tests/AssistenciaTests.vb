@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ' J4: the service order, opened as the program opens it; its messages are answered by the test.
 Public Class AssistenciaTests
     Private oDados As New Cl_Dados
@@ -22,7 +20,7 @@ Public Class AssistenciaTests
     Private Sub Escreve(ByVal f As Form, ByVal tb As TextBox, ByVal sTexto As String, ByVal seguinte As Control)
         tb.Focus()
         tb.Text = sTexto
-        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tb, {New KeyPressEventArgs("x"c)})
+        Evento(tb, "OnKeyPress", New KeyPressEventArgs("x"c))
         seguinte.Focus()
     End Sub
 
@@ -142,10 +140,6 @@ Public Class AssistenciaTests
     Private Function Vista(ByVal g As Syncfusion.Windows.Forms.Grid.Grouping.GridGroupingControl) As DataGridView
         Return CType(g.Controls(0), DataGridView)
     End Function
-
-    Private Sub Evento(ByVal c As Control, ByVal sMetodo As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(sMetodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
-    End Sub
 
     ' A cost still being typed when another line changes counts once in the totals.
     <Test> Public Sub Totais_ContamUmaVezACelulaEmEdicao()

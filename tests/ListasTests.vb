@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ' J2, J3, J5: the main window's lists, the order list, the analyses and a pick list.
 Public Class ListasTests
     <SetUp> Public Sub Prepara()
@@ -68,7 +66,7 @@ Public Class ListasTests
         Abre(f, Sub()
                     For Each c In "1 2"
                         Dim a As New KeyPressEventArgs(c)
-                        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.Tb_Numero, {a})
+                        Evento(f.Tb_Numero, "OnKeyPress", a)
                         If Not a.Handled Then f.Tb_Numero.AppendText(c)
                     Next
                     Assert.That(f.Tb_Numero.Text, [Is].EqualTo("12"))
@@ -121,10 +119,10 @@ Public Class ListasTests
     End Sub
 
     <Test> Public Sub ListaClientes_DevolveOCodigoEscolhido()
-        AoAbrir("Lista de Clientes") = Sub(f) GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.Enter)})
+        AoAbrir("Lista de Clientes") = Sub(f) Evento(f, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Responde()
         Assert.That(New cl_Listas().ListaClientes(), [Is].EqualTo("C001"))
-        AoAbrir("Lista de Clientes") = Sub(f) GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.Escape)})
+        AoAbrir("Lista de Clientes") = Sub(f) Evento(f, "OnKeyDown", New KeyEventArgs(Keys.Escape))
         Assert.That(New cl_Listas().ListaClientes(), [Is].EqualTo(""))
     End Sub
 End Class
