@@ -244,8 +244,9 @@ Partial Public Class FrmAssistencia
 
     ''' <summary>
     ''' The "Valores" tab, by the rules of Cl_Dados.LerAssFatCustos: a line sells Qtd × PUnitario ×
-    ''' (1 − Desconto/100), rounded to 2, when Faturar; labour and materials cost Qtd × PCusto; an
-    ''' outside service sells Valor and costs ValorCusto when Faturar.
+    ''' (1 − Desconto/100), rounded to 2 with halves away from zero as SQL's round does, when Faturar;
+    ''' labour and materials cost Qtd × PCusto; an outside service sells Valor and costs ValorCusto
+    ''' when Faturar.
     ''' </summary>
     Private Sub CalculaTotais()
         ' Reading the records ends a line being edited, which runs CalculaTotais for that change
@@ -260,9 +261,9 @@ Partial Public Class FrmAssistencia
                 Dim r = oRecords(i)
                 Dim dQtd As Decimal = TransformaEmDouble(r.GetValue("Qtd"))
                 If TransformaEmDouble(r.GetValue("Faturar")) <> 0 Then
-                    dVenda += Math.Round(dQtd * CDec(TransformaEmDouble(r.GetValue("PUnitario"))) * (1 - CDec(TransformaEmDouble(r.GetValue("Desconto"))) / 100), 2)
+                    dVenda += Math.Round(dQtd * CDec(TransformaEmDouble(r.GetValue("PUnitario"))) * (1 - CDec(TransformaEmDouble(r.GetValue("Desconto"))) / 100), 2, MidpointRounding.AwayFromZero)
                 End If
-                Dim dCusto As Decimal = Math.Round(dQtd * CDec(TransformaEmDouble(r.GetValue("PCusto"))), 2)
+                Dim dCusto As Decimal = Math.Round(dQtd * CDec(TransformaEmDouble(r.GetValue("PCusto"))), 2, MidpointRounding.AwayFromZero)
                 If oRecords Is oOpera Then dTotalMao += dCusto Else dTotalMat += dCusto
             Next
         Next
@@ -275,7 +276,7 @@ Partial Public Class FrmAssistencia
         Next
         dTotalAssist = dVenda
         Dim dCustoTotal As Decimal = dTotalMao + dTotalMat + dTotalExterno
-        Dim dIva As Decimal = Math.Round(dVenda * dIva23 / 100, 2)
+        Dim dIva As Decimal = Math.Round(dVenda * dIva23 / 100, 2, MidpointRounding.AwayFromZero)
         Dim dMargem As Decimal = dVenda - dCustoTotal
         Tb_Mao.Text = dTotalMao.ToString("n2")
         Tb_Mat.Text = dTotalMat.ToString("n2")
@@ -378,7 +379,15 @@ Partial Public Class FrmAssistencia
             Dim lNumero As Long = TransformaEmLong(Tb_Numero.Text)
             Dim oWhere As New List(Of String)
             For Each r As DataRow In oDados.LerOpera(lNumero).Rows : oDados.PreparaApagarLinhaOpera(TransformaEmLong(r("Id")), oWhere) : Next
-            For Each r As DataRow In oDados.LerMaterial(lNumero).Rows : oDados.PreparaApagarLinhaMat(TransformaEmLong(r("Id")), oWhere) : Next
+            For Each r As DataRow In oDados.LerMaterial(lNumero).Rows
+                oDados.PreparaApagarLinhaMat(TransformaEmLong(r("Id")), oWhere)
+                ' a consumed line's document is deleted, as Bt_Conf_Click does, so its stock returns
+                If TransformaEmString(r("DocConsumo")) > "" Then
+                    Dim vDoc() As String = Split(TransformaEmString(r("DocConsumo")), "/")
+                    mDocCom = New DocumentoComercial(Variaveis.mApiXGCO)
+                    mDocCom.Delete(vDoc(0), vDoc(3), vDoc(1), vDoc(2))
+                End If
+            Next
             For Each r As DataRow In oDados.LerServExterno(lNumero).Rows : oDados.PreparaApagarLinhaExt(TransformaEmLong(r("Id")), oWhere) : Next
             oDados.GravaemTransacao(oWhere)
             oDados.AnulaAssistencia(lNumero)

@@ -46,6 +46,7 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
             AddHandler Vista.EditingControlShowing, AddressOf Vista_EditingControlShowing
             AddHandler Vista.RowLeave, AddressOf Vista_RowLeave
             AddHandler Vista.Leave, AddressOf Vista_RowLeave
+            AddHandler Vista.ColumnHeaderMouseClick, AddressOf Vista_ColumnHeaderMouseClick
         End Sub
 
         Public Shadows Property BorderStyle As BorderStyle
@@ -164,6 +165,14 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                               End Sub)
         End Sub
 
+        ' Where the options allow it, a header click sorts the records by its column, a second one the other way.
+        Private Sub Vista_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs)
+            If Not TableOptions.AllowSortColumns OrElse e.Button <> MouseButtons.Left OrElse TableDescriptor.GroupedColumns.Count > 0 Then Exit Sub
+            Dim s = "[" & Vista.Columns(e.ColumnIndex).Name & "]"
+            mDados.DefaultView.Sort = If(mDados.DefaultView.Sort = s, s & " DESC", s)
+            Refresca()
+        End Sub
+
         ' A list cell with no value starts with no item chosen.
         Private Sub Vista_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs)
             Dim cb = TryCast(e.Control, ComboBox)
@@ -243,7 +252,8 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
                     col = New DataGridViewTextBoxColumn With {.ValueType = mDados.Columns(c.MappingName).DataType}
                 End If
                 col.Name = c.MappingName
-                col.SortMode = DataGridViewColumnSortMode.NotSortable
+                col.SortMode = If(TableOptions.AllowSortColumns, DataGridViewColumnSortMode.Programmatic, DataGridViewColumnSortMode.NotSortable)
+                If mDados.DefaultView.Sort.StartsWith("[" & col.Name & "]") Then col.HeaderCell.SortGlyphDirection = If(mDados.DefaultView.Sort.EndsWith(" DESC"), SortOrder.Descending, SortOrder.Ascending)
                 Vista.Columns.Add(col)
                 Aplica(c)
             Next
@@ -349,7 +359,8 @@ Namespace Syncfusion.Windows.Forms.Grid.Grouping
     End Class
 
     Public Class GridTableOptions
-        Public Property AllowSortColumns As Boolean
+        ''' <summary>As in Syncfusion's grid, a header click sorts unless this is set False.</summary>
+        Public Property AllowSortColumns As Boolean = True
         Public Property ListBoxSelectionColorOptions As GridListBoxSelectionColorOptions
         Public Property ListBoxSelectionMode As SelectionMode
         Public Property AllowSelection As GridSelectionFlags

@@ -237,10 +237,6 @@ Namespace Syncfusion.Windows.Forms.Grid
             mLinhas = mGrelha.LinhasVisiveis()
             mLinha = 0
             mPagina = 0
-            Dim r = DefaultPageSettings.Bounds
-            Dim m = DefaultPageSettings.Margins
-            Dim iPorPagina = Math.Max(1, (r.Height - m.Top - m.Bottom - HeaderHeight - FooterHeight) \ AlturaLinha - 1)
-            mPaginas = Math.Max(1, CInt(Math.Ceiling(mLinhas.Count / iPorPagina)))
         End Sub
 
         Protected Overrides Sub OnPrintPage(e As System.Drawing.Printing.PrintPageEventArgs)
@@ -249,6 +245,8 @@ Namespace Syncfusion.Windows.Forms.Grid
             If Type.GetType("Mono.Runtime") IsNot Nothing Then e.Graphics.ScaleTransform(0.72F, 0.72F)
             mPagina += 1
             Dim b = e.MarginBounds
+            ' pages are counted on the first as they are filled: the header row, then the rows that fit above the footer
+            If mPagina = 1 Then mPaginas = Math.Max(1, CInt(Math.Ceiling(mLinhas.Count / Math.Max(1, (b.Height - HeaderHeight - FooterHeight) \ AlturaLinha - 1))))
             Dim a As New GridPrintHeaderFooterTemplateArgs With {.Graphics = e.Graphics, .PageNumber = mPagina, .PageCount = mPaginas,
                 .DrawRectangle = New Rectangle(b.Left, b.Top, b.Width, HeaderHeight)}
             RaiseEvent DrawGridPrintHeader(Me, a)

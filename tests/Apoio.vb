@@ -53,7 +53,7 @@ Public Module Apoio
 
     ''' <summary>Raises a control's protected On... event method, as Windows Forms does for input.</summary>
     Public Sub Evento(ByVal c As Control, ByVal sMetodo As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(sMetodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+        c.GetType().GetMethod(sMetodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
     End Sub
 
     Public Sub Responde()

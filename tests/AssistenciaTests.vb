@@ -129,12 +129,17 @@ Public Class AssistenciaTests
 
     <Test> Public Sub Anular_ApagaAOrdemEAsLinhas()
         Dim lNumero = NovaOrdem()
+        Encerra(lNumero, 3, DialogResult.Yes, DialogResult.No)
+        Assert.That(oDados.LerArtArm("DISCO1T", "A1").Rows(0)("Stock"), [Is].EqualTo(1D))
         Respostas.Enqueue(DialogResult.Yes)
         Dim f As New FrmAssistencia With {.bNovaOrdem = False, .inNumero = lNumero}
         Abre(f, Sub() f.bt_Anular.PerformClick())
         Assert.That(oDados.LerOrdemCab(lNumero).Rows.Count, [Is].EqualTo(0))
         Assert.That(oDados.LerCliente_ATI(lNumero).Rows.Count, [Is].EqualTo(0))
         Assert.That(oDados.LerOpera(lNumero).Rows.Count + oDados.LerMaterial(lNumero).Rows.Count + oDados.LerServExterno(lNumero).Rows.Count, [Is].EqualTo(0))
+        ' the consumption document goes too, and its stock returns
+        Assert.That(Sql("SELECT * FROM isi_SDK_Documentos").Rows.Count, [Is].EqualTo(0))
+        Assert.That(oDados.LerArtArm("DISCO1T", "A1").Rows(0)("Stock"), [Is].EqualTo(2D))
     End Sub
 
     Private Function Vista(ByVal g As Syncfusion.Windows.Forms.Grid.Grouping.GridGroupingControl) As DataGridView

@@ -3,6 +3,8 @@ Public Class ImpressaoTests
     <Test> Public Sub FrmAnalise_ImprimeCabecalhoLinhasERodape()
         NovaBase("t_imprime")
         Executa("INSERT INTO isi_ELBEREN_Ordem_Cab (NoOrdem, Data, Cliente, Tecnico, Estado) VALUES (1, '2026-12-01', 'C001', 'admin', 0), (2, '2026-12-02', 'C002', 'admin', 1)")
+        ' 68 orders: more than one landscape page holds
+        Executa("INSERT INTO isi_ELBEREN_Ordem_Cab (NoOrdem, Data, Cliente, Tecnico, Estado) SELECT seq, '2026-12-02', 'C002', 'admin', 1 FROM seq_3_to_68")
         Executa("INSERT INTO isi_ELBEREN_Clientes (NoOrdem, Cliente, Nome) VALUES (1, 'C001', 'Ana Sousa'), (2, 'C002', 'Bruno Costa')")
         Dim sPasta = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim antes = If(IO.Directory.Exists(sPasta), IO.Directory.GetFiles(sPasta, "*.pdf"), New String() {})
@@ -27,9 +29,11 @@ Public Class ImpressaoTests
         p.WaitForExit()
         Assert.That(sTexto, Does.Contain("Assistências por Técnico"))
         Assert.That(sTexto, Does.Contain("01-12-2026 a 02-12-2026"))
-        Assert.That(sTexto, Does.Contain("Técnico: admin-Administrador - 2 Items"))
+        Assert.That(sTexto, Does.Contain("Técnico: admin-Administrador - 68 Items"))
         Assert.That(sTexto, Does.Contain("Bruno Costa"))
-        Assert.That(sTexto, Does.Contain("Pág. 1 de 1"))
+        ' the footers count the pages printed
+        Assert.That(sTexto.Split(ChrW(12)).Count(Function(t) t.Trim() > ""), [Is].EqualTo(2))
+        Assert.That(sTexto, Does.Contain("Pág. 1 de 2").And.Contain("Pág. 2 de 2"))
         Assert.That(sTexto, Does.Contain("Data: "))
     End Sub
 End Class

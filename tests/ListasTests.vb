@@ -73,6 +73,32 @@ Public Class ListasTests
                 End Sub)
     End Sub
 
+    ' J3: a header click sorts the list by its column, a second one the other way; a double-click opens the order shown.
+    <Test> Public Sub FrmListaOrdens_OrdenaPeloCabecalhoEAbreAMostrada()
+        Dim iAberta As Long
+        AoAbrir("Assistência") = Sub(j)
+                                     iAberta = CType(j, FrmAssistencia).inNumero
+                                     j.Close()
+                                 End Sub
+        Dim f As New FrmListaOrdens
+        Abre(f, Sub()
+                    f.dtp_PrData.Value = #12/1/2026#
+                    f.Cb_Estado.SelectedIndex = 6
+                    f.Bt_Carga.PerformClick()
+                    Dim v = CType(f.Grid.Controls(0), DataGridView)
+                    Dim Clica = Sub(sColuna As String) Evento(v, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(v.Columns(sColuna).Index, -1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
+                    Dim Mostrados = Function(sColuna As String) v.Rows.Cast(Of DataGridViewRow).Where(Function(l) Not l.IsNewRow).Select(Function(l) l.Cells(sColuna).Value).ToArray()
+                    Clica("NoOrdem")
+                    Clica("NoOrdem")
+                    Assert.That(Mostrados("NoOrdem"), [Is].EqualTo({5L, 4L, 3L, 2L, 1L}))
+                    Clica("Nome")
+                    Assert.That(Mostrados("Nome"), [Is].EqualTo(New Object() {DBNull.Value, DBNull.Value, "Ana Sousa", "Bruno Costa", "Bruno Costa"}))
+                    v.CurrentCell = v.Rows(2).Cells(0)
+                    Evento(v, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 2))
+                End Sub)
+        Assert.That(iAberta, [Is].EqualTo(1))
+    End Sub
+
     Private Function Analise(ByVal iTipo As Short, ByVal passos As Action(Of FrmAnalise)) As FrmAnalise
         Dim f As New FrmAnalise With {.inTipo = iTipo}
         Abre(f, Sub()
