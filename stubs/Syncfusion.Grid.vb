@@ -234,6 +234,14 @@ Namespace Syncfusion.Windows.Forms.Grid
 
         Protected Overrides Sub OnBeginPrint(e As System.Drawing.Printing.PrintEventArgs)
             MyBase.OnBeginPrint(e)
+            ' Mono hands CUPS a landscape option that turns and cuts the pages after the first, and lays a landscape
+            ' page's margins crosswise: a landscape page is asked for as a portrait paper of swapped size instead
+            Dim ps = DefaultPageSettings
+            If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso ps.Landscape Then
+                Dim papel = ps.PaperSize
+                ps.Landscape = False
+                ps.PaperSize = New System.Drawing.Printing.PaperSize(papel.PaperName, papel.Height, papel.Width)
+            End If
             mLinhas = mGrelha.LinhasVisiveis()
             mLinha = 0
             mPagina = 0
@@ -241,8 +249,9 @@ Namespace Syncfusion.Windows.Forms.Grid
 
         Protected Overrides Sub OnPrintPage(e As System.Drawing.Printing.PrintPageEventArgs)
             MyBase.OnPrintPage(e)
-            ' page and margin bounds are in hundredths of an inch; Mono's printer graphics draws in points
-            If Type.GetType("Mono.Runtime") IsNot Nothing Then e.Graphics.ScaleTransform(0.72F, 0.72F)
+            ' page and margin bounds are in hundredths of an inch; Mono's printer graphics draws in points and keeps
+            ' the last page's transform
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then e.Graphics.Transform = New System.Drawing.Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
             mPagina += 1
             Dim b = e.MarginBounds
             ' pages are counted on the first as they are filled: the header row, then the rows that fit above the footer

@@ -5,6 +5,7 @@ Public Class ImpressaoTests
         Executa("INSERT INTO isi_ELBEREN_Ordem_Cab (NoOrdem, Data, Cliente, Tecnico, Estado) VALUES (1, '2026-12-01', 'C001', 'admin', 0), (2, '2026-12-02', 'C002', 'admin', 1)")
         ' 68 orders: more than one landscape page holds
         Executa("INSERT INTO isi_ELBEREN_Ordem_Cab (NoOrdem, Data, Cliente, Tecnico, Estado) SELECT seq, '2026-12-02', 'C002', 'admin', 1 FROM seq_3_to_68")
+        Executa("UPDATE isi_ELBEREN_Ordem_Cab SET DataPrevista = '2026-12-20'")
         Executa("INSERT INTO isi_ELBEREN_Clientes (NoOrdem, Cliente, Nome) VALUES (1, 'C001', 'Ana Sousa'), (2, 'C002', 'Bruno Costa')")
         Dim sPasta = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim antes = If(IO.Directory.Exists(sPasta), IO.Directory.GetFiles(sPasta, "*.pdf"), New String() {})
@@ -24,16 +25,29 @@ Public Class ImpressaoTests
         Next
         Assert.That(sPdf, [Is].Not.Null, "no PDF in " & sPasta)
         Threading.Thread.Sleep(1000)
-        Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & sPdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim sTexto = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
+        Dim Pdf = Function(sModo As String)
+                      Dim p = Process.Start(New ProcessStartInfo("pdftotext", sModo & " """ & sPdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                      Dim s = p.StandardOutput.ReadToEnd()
+                      p.WaitForExit()
+                      Return s
+                  End Function
+        Dim sTexto = Pdf("-layout")
         Assert.That(sTexto, Does.Contain("Assistências por Técnico"))
         Assert.That(sTexto, Does.Contain("01-12-2026 a 02-12-2026"))
         Assert.That(sTexto, Does.Contain("Técnico: admin-Administrador - 68 Items"))
         Assert.That(sTexto, Does.Contain("Bruno Costa"))
-        ' the footers count the pages printed
-        Assert.That(sTexto.Split(ChrW(12)).Count(Function(t) t.Trim() > ""), [Is].EqualTo(2))
-        Assert.That(sTexto, Does.Contain("Pág. 1 de 2").And.Contain("Pág. 2 de 2"))
+        ' the footers count the pages printed: 34 lines a page between the margins set, 69 with the group's
+        Assert.That(sTexto.Split(ChrW(12)).Count(Function(t) t.Trim() > ""), [Is].EqualTo(3))
+        Assert.That(sTexto, Does.Contain("Pág. 1 de 3").And.Contain("Pág. 3 de 3"))
         Assert.That(sTexto, Does.Contain("Data: "))
+        ' page 2 is drawn as page 1: footer at the same size, last column (Data Prevista) at the same place, rows with their value
+        Dim paginas = Pdf("-bbox").Split(New String() {"<page "}, StringSplitOptions.None).Skip(1).ToArray()
+        Dim Palavra = Function(sPagina As String, sPalavra As String) Text.RegularExpressions.Regex.Match(sPagina, "xMin=""([\d.]+)"" yMin=""([\d.]+)"" xMax=""[\d.]+"" yMax=""([\d.]+)"">" & sPalavra & "<")
+        For Each sPalavra In {"Pág.", "Prevista"}
+            Dim m1 = Palavra(paginas(0), sPalavra), m2 = Palavra(paginas(1), sPalavra)
+            Assert.That(Val(m2.Groups(1).Value), [Is].EqualTo(Val(m1.Groups(1).Value)).Within(0.01), sPalavra)
+            Assert.That(Val(m2.Groups(3).Value) - Val(m2.Groups(2).Value), [Is].EqualTo(Val(m1.Groups(3).Value) - Val(m1.Groups(2).Value)).Within(0.01), sPalavra)
+        Next
+        Assert.That(paginas(1), Does.Contain(">20-12-2026<"))
     End Sub
 End Class
