@@ -124,7 +124,7 @@ Public Class Cl_Dados
         Sucesso = cDados.ExecutaSql(sql)
         cDados = Nothing
 
-        Return True
+        Return Sucesso
     End Function
 
     Public Function GravaEquipamento(ByVal dtIn As DataTable, ByVal sCodigo As String) As Boolean
@@ -272,7 +272,7 @@ Public Class Cl_Dados
         Sucesso = cDados.ExecutaSql(sql)
         cDados = Nothing
 
-        Return True
+        Return Sucesso
     End Function
 
     Public Function EscreverParametros(ByVal dtIn As DataTable, ByVal iNumero As Short) As Boolean
@@ -901,7 +901,7 @@ Public Class Cl_Dados
         Sucesso = cDados.ExecutaSql(sql)
         cDados = Nothing
 
-        Return True
+        Return Sucesso
     End Function
 
     Public Function AnulaCliente_ATI(ByVal lOrdem As Long) As Boolean
@@ -916,7 +916,7 @@ Public Class Cl_Dados
         Sucesso = cDados.ExecutaSql(sql)
         cDados = Nothing
 
-        Return True
+        Return Sucesso
     End Function
 
     Public Function ListaPostais() As DataTable

@@ -17,50 +17,51 @@ Public Class Cl_EnviarMail
         Dim sDestinos() As String
         Dim i As Int16
         If UsaTls = 1 Then
-            EnviarTLS(sRemete, sPara, sAssunto, sTexto, sCC, sBCC, sErro, sEmailEmissorSMTP, sPasswordSMTP, sPortaSMTP, sServidorSMTP, sAttach)
-            Return True
+            Return EnviarTLS(sRemete, sPara, sAssunto, sTexto, sCC, sBCC, sErro, sEmailEmissorSMTP, sPasswordSMTP, sPortaSMTP, sServidorSMTP, sAttach)
         End If
         Try
-            Dim myMessage As MailMessage = New MailMessage()
-            myMessage.From = New MailAddress(sRemete) 'From Address 
-            sDestinos = Split(sPara, ";")
-            For i = 0 To UBound(sDestinos)
-                myMessage.To.Add(New MailAddress(sDestinos(i)))
-            Next
-            myMessage.SubjectEncoding = System.Text.Encoding.UTF8
-            myMessage.Subject = sAssunto
-            myMessage.Body = sTexto
-            If sCC > "" Then
-                sDestinos = Split(sCC, ";")
+            ' Disposing the message also closes its attachment's file.
+            Using myMessage As MailMessage = New MailMessage()
+                myMessage.From = New MailAddress(sRemete) 'From Address 
+                sDestinos = Split(sPara, ";")
                 For i = 0 To UBound(sDestinos)
-                    myMessage.CC.Add(sDestinos(i))
+                    myMessage.To.Add(New MailAddress(sDestinos(i)))
                 Next
-            End If
-            If sBCC > "" Then
-                sDestinos = Split(sBCC, ";")
-                For i = 0 To UBound(sDestinos)
-                    myMessage.Bcc.Add(sDestinos(i))
-                Next
-            End If
-            myMessage.Priority = MailPriority.High
-            If sAttach > "" Then
-                Dim attachment As System.Net.Mail.Attachment
-                attachment = New System.Net.Mail.Attachment(sAttach)
-                myMessage.Attachments.Add(attachment)
-            End If
-            myMessage.DeliveryNotificationOptions = Net.Mail.DeliveryNotificationOptions.OnFailure
-            Dim SMPTclient As SmtpClient
-            SMPTclient = New SmtpClient
-            With SMPTclient
-                .Credentials = New System.Net.NetworkCredential(sEmailEmissorSMTP, sPasswordSMTP) 'Username and password of your mail server 
-                .Port = CInt(sPortaSMTP)
-                .EnableSsl = False
-                .Host = sServidorSMTP
-            End With
-            myMessage.IsBodyHtml = True
-            SMPTclient.Send(myMessage)
-            sErro = ""
-            Return True
+                myMessage.SubjectEncoding = System.Text.Encoding.UTF8
+                myMessage.Subject = sAssunto
+                myMessage.Body = sTexto
+                If sCC > "" Then
+                    sDestinos = Split(sCC, ";")
+                    For i = 0 To UBound(sDestinos)
+                        myMessage.CC.Add(sDestinos(i))
+                    Next
+                End If
+                If sBCC > "" Then
+                    sDestinos = Split(sBCC, ";")
+                    For i = 0 To UBound(sDestinos)
+                        myMessage.Bcc.Add(sDestinos(i))
+                    Next
+                End If
+                myMessage.Priority = MailPriority.High
+                If sAttach > "" Then
+                    Dim attachment As System.Net.Mail.Attachment
+                    attachment = New System.Net.Mail.Attachment(sAttach)
+                    myMessage.Attachments.Add(attachment)
+                End If
+                myMessage.DeliveryNotificationOptions = Net.Mail.DeliveryNotificationOptions.OnFailure
+                Dim SMPTclient As SmtpClient
+                SMPTclient = New SmtpClient
+                With SMPTclient
+                    .Credentials = New System.Net.NetworkCredential(sEmailEmissorSMTP, sPasswordSMTP) 'Username and password of your mail server 
+                    .Port = CInt(sPortaSMTP)
+                    .EnableSsl = False
+                    .Host = sServidorSMTP
+                End With
+                myMessage.IsBodyHtml = True
+                SMPTclient.Send(myMessage)
+                sErro = ""
+                Return True
+            End Using
         Catch ex As Exception
             sErro = Err.Description.ToString
             Return False
@@ -120,6 +121,7 @@ Public Class Cl_EnviarMail
             sErro = ""
         Catch ex As Exception
             sErro = ex.Message
+            Return False
         End Try
         Return True
 

@@ -35,13 +35,15 @@ Public Class Cl_Utilizadores
         MySql.ConectionString = Variaveis.mySession.ConnectionString.ToString()
         Dim dt As DataTable
         Dim bRet As Boolean = False
+        ' The deletes and inserts stand or fall together, so a failed insert leaves the user as it was.
+        Dim ts As New Transactions.TransactionScope()
 
 
         Try
             sSql = "DELETE FROM isi_Utilizadores WHERE (CodUtil = '" & Replace(sCodigo, "'", "''") & "')"
             bRet = MySql.ExecutaSql(sSql)
             sSql = " delete from isi_Utilizadores_EXT WHERE(CodUtil = '" & Replace(sCodigo, "'", "''") & "')"
-            bRet = MySql.ExecutaSql(sSql)
+            bRet = bRet And MySql.ExecutaSql(sSql)
 
 
             sSql = "SELECT  CodUtil, Nome, Password,eMail,CustoHora FROM   isi_Utilizadores " & _
@@ -59,7 +61,7 @@ Public Class Cl_Utilizadores
                 dtRow.Item("CustoHora") = dtIn.Rows(0).Item("CustoHora")
                 b = Nothing
                 dt.Rows.Add(dtRow)
-                bRet = MySql.DataTable_Set(dt, sSql)
+                bRet = bRet And MySql.DataTable_Set(dt, sSql)
             End If
 
             sSql = "SELECT CodUtil, Nivel FROM isi_Utilizadores_EXT " & _
@@ -74,14 +76,16 @@ Public Class Cl_Utilizadores
                 dtRow.Item("Nivel") = dtIn.Rows(0).Item("Nivel")
 
                 dt.Rows.Add(dtRow)
-                bRet = MySql.DataTable_Set(dt, sSql)
+                bRet = bRet And MySql.DataTable_Set(dt, sSql)
             End If
 
+            If bRet Then ts.Complete()
         Catch ex As Exception
 
             bRet = False
 
         End Try
+        ts.Dispose()
 
         MySql = Nothing
 

@@ -437,9 +437,10 @@ Public Class FrmAnalise
             .TableDescriptor.Columns("DataPrevista").Appearance.AnyRecordFieldCell.ShowButtons = GridShowButtons.Hide
             .TableDescriptor.Columns("DataPrevista").ReadOnly = True
 
-            ' The groups start expanded, which is why Limpar sets the button text to "&Colapsar".
-            ' The first click therefore collapses them.
+            ' The groups start expanded, so the button offers "&Colapsar" and its first click
+            ' collapses them.
             .Table.ExpandAllGroups()
+            Me.Bt_Expand.Text = "&Colapsar"
 
         End With
     End Sub
@@ -534,8 +535,9 @@ Public Class FrmAnalise
             .TableDescriptor.Columns("DataPrevista").Appearance.AnyRecordFieldCell.ShowButtons = GridShowButtons.Hide
             .TableDescriptor.Columns("DataPrevista").ReadOnly = True
 
-            ' The groups start expanded to match the initial "&Colapsar" caption on Bt_Expand.
+            ' The groups start expanded, to match the "&Colapsar" caption set on Bt_Expand.
             .Table.ExpandAllGroups()
+            Me.Bt_Expand.Text = "&Colapsar"
 
         End With
     End Sub
@@ -754,6 +756,7 @@ Public Class FrmAnalise
 
         fnt.Dispose()
         sf.Dispose()
+        br.Dispose()
 
     End Sub
 

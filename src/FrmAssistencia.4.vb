@@ -332,6 +332,7 @@ Partial Public Class FrmAssistencia
                     ' the string. ConsumosAApagar(k) must split into at least four parts, or this
                     ' indexing throws. The delete runs at once, before the commit at the end.
                     Dim tResult As Result = mDocCom.Delete(vDoc(0), vDoc(3), vDoc(1), vDoc(2))
+                    If Not tResult.Sucesso Then MsgBox("Deve anular manualmente o documento " & ConsumosAApagar(k) & vbCrLf & tResult.Mensagem, MsgBoxStyle.Critical, "Assistências")
                 End If
             Next
         End If

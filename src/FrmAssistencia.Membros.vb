@@ -389,10 +389,11 @@ Partial Public Class FrmAssistencia
                 End If
             Next
             For Each r As DataRow In oDados.LerServExterno(lNumero).Rows : oDados.PreparaApagarLinhaExt(TransformaEmLong(r("Id")), oWhere) : Next
-            oDados.GravaemTransacao(oWhere)
-            oDados.AnulaAssistencia(lNumero)
-            oDados.AnulaCliente_ATI(lNumero)
-            bt_sair_Click(sender, e)
+            If oDados.GravaemTransacao(oWhere) AndAlso oDados.AnulaAssistencia(lNumero) AndAlso oDados.AnulaCliente_ATI(lNumero) Then
+                bt_sair_Click(sender, e)
+            Else
+                MsgBox("Erro na anulação da Assistência!", MsgBoxStyle.Critical, "Assistências")
+            End If
         End If
     End Sub
 

@@ -107,12 +107,12 @@ Public Class FrmListaOrdens
         Dim lnumero As Long
 
         snome = Me.Tb_Cliente.Text
-        ' An empty number box is sent as 0; the KeyPress handler below drops letters, punctuation,
-        ' symbols and white space typed into it.
+        ' An empty number box, or pasted text that is no number, is sent as 0; the KeyPress handler
+        ' below drops letters, punctuation, symbols and white space typed into it.
         If Me.Tb_Numero.Text = "" Then
             lnumero = 0
         Else
-            lnumero = CType(Me.Tb_Numero.Text, Long)
+            lnumero = RotinasBase.TransformaEmLong(Me.Tb_Numero.Text)
         End If
 
         ' Dates go out as yyyy-MM-dd no matter how the pickers show them, and the blank technician
@@ -145,14 +145,16 @@ Public Class FrmListaOrdens
         End With
     End Sub
 
+    Private Grid_DF As GridDynamicFilter
+
     Sub ActGrelhaCampos(ByVal dt As DataTable)
         With Me.Grid
             .DataSource = dt
             .TableOptions.AllowSelection = GridSelectionFlags.Row Or GridSelectionFlags.AlphaBlend
             .TableModel.Options.AlphaBlendSelectionColor = Color.Violet
             .TopLevelGroupOptions.ShowCaption = False
-            Dim Grid_DF As New GridDynamicFilter
-            Grid_DF.WireGrid(Me.Grid)
+            ' The filter is wired to the grid once, not on every reload.
+            If Grid_DF Is Nothing Then Grid_DF = New GridDynamicFilter : Grid_DF.WireGrid(Me.Grid)
             .TopLevelGroupOptions.ShowFilterBar = True
 
             Dim Col As GridColumnDescriptor
@@ -245,6 +247,7 @@ Public Class FrmListaOrdens
             ' Reloading after the modal dialog closes shows any change made to the order, such as
             ' a new state.
             CarregaOrdens()
+            FAssist.Dispose()
             FAssist = Nothing
         End If
     End Sub
@@ -279,6 +282,7 @@ Public Class FrmListaOrdens
         FAssist.bNovaOrdem = True
         FAssist.ShowDialog()
         CarregaOrdens()
+        FAssist.Dispose()
         FAssist = Nothing
     End Sub    'Fim Bt_Nova
 
@@ -307,6 +311,7 @@ Public Class FrmListaOrdens
             FAssist.bNovaOrdem = False
             FAssist.ShowDialog()
             CarregaOrdens()
+            FAssist.Dispose()
             FAssist = Nothing
         End If
         oListas = Nothing

@@ -194,13 +194,15 @@ Public Class FrmParametros
                     myDt.Rows(0)("Barras") = 0
                 End If
             End If
-            oDados.EscreverParametros(myDt, 1)
+            If Not oDados.EscreverParametros(myDt, 1) Then Throw New Exception("Erro na gravação dos Parâmetros!")
         Catch ex As Exception
-
+            ' The form stays open with what was typed, and the table as it was read.
+            myDt.RejectChanges()
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "")
+            Exit Sub
         End Try
 
-        ' These INI values are written after the Try block, so they are saved whether or not the
-        ' table write succeeds.
+        ' These INI values are written once the table write has succeeded.
         Dim Ini As New Geral.ini
         Ini.FicheiroIni = mySession.FicheiroIni
         Ini.Escrever("EMAIL_Clientes", "Remetente", Me.Tb_Remete.Text, False)
@@ -240,6 +242,7 @@ Public Class FrmParametros
     Private Sub Bt_EMail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bt_EMail.Click
         Dim FrmEmail As New FrmConfigMail
         FrmEmail.ShowDialog()
+        FrmEmail.Dispose()
         FrmEmail = Nothing
 
     End Sub

@@ -92,6 +92,8 @@ Public Class FrmUtilizadores
     End Sub
 
     Private Sub Bt_Conf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bt_Conf.Click
+        ' With no code there is no user read by Tb_codigo_Validating to write.
+        If Trim(Tb_codigo.Text) = "" Then Tb_codigo.Select() : Exit Sub
         Try
             If rsMode = RsTipo.NewRecord Then
                 Dim dtRow As DataRow
@@ -109,15 +111,18 @@ Public Class FrmUtilizadores
                 dtUtil.Rows(0).Item("Password") = tb_password.Text.ToString
                 dtUtil.Rows(0).Item("Nivel") = cb_Nivel.SelectedIndex
                 dtUtil.Rows(0).Item("eMail") = Tb_Mail.Text.ToString
-                dtUtil.Rows(0).Item("CustoHora") = Tb_CustoHora.Text.ToString
+                dtUtil.Rows(0).Item("CustoHora") = RotinasBase.TransformaEmDouble(Tb_CustoHora.Text.ToString)
 
             End If
 
             Dim cls As Cl_Utilizadores
             cls = New Cl_Utilizadores
-            cls.Escrever(dtUtil, Tb_codigo.Text)
+            If Not cls.Escrever(dtUtil, Tb_codigo.Text) Then Throw New Exception("Erro na gravação do Utilizador!")
         Catch ex As Exception
-
+            ' The form keeps what was typed, and the table goes back to what was read.
+            dtUtil.RejectChanges()
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Utilizadores")
+            Exit Sub
         End Try
         LimpaForm()
         Tb_codigo.Select()

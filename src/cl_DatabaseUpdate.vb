@@ -236,7 +236,7 @@ Public Class cl_DataBaseUpdate
         ' materials, 2 for labour operations, 3 for external services.
         sSql += " CREATE Table #TempTable"
         sSql += " ("
-        sSql += " NoOrdem Int,Id INT,Artigo NVARCHAR(15),Descritivo NVARCHAR(255),Qtd Int,"
+        sSql += " NoOrdem Int,Id INT,Artigo NVARCHAR(15),Descritivo NVARCHAR(255),Qtd Money,"
         sSql += " PUnitario Decimal(18, 2),Desconto Decimal(18, 2), p Int,Faturar Int)"
 
         sSql += " INSERT INTO #TempTable"
@@ -331,7 +331,7 @@ Public Class cl_DataBaseUpdate
         sSql += " SET NOCOUNT ON;"
         sSql += " CREATE Table #TempTable"
         sSql += " ("
-        sSql += " NoOrdem Int,Id INT,Artigo NVARCHAR(15),Descritivo NVARCHAR(255),Qtd Int,"
+        sSql += " NoOrdem Int,Id INT,Artigo NVARCHAR(15),Descritivo NVARCHAR(255),Qtd Money,"
         sSql += " PUnitario Decimal(18, 2),Desconto Decimal(18, 2), p Int,Faturar Int)"
 
         sSql += " INSERT INTO #TempTable"
@@ -405,7 +405,7 @@ Public Class cl_DataBaseUpdate
         sSql += " SET NOCOUNT ON;"
         sSql += " CREATE Table #TempTable"
         sSql += " ("
-        sSql += " NoOrdem Int,Id INT,Artigo NVARCHAR(15),Descritivo NVARCHAR(255),Qtd Int,"
+        sSql += " NoOrdem Int,Id INT,Artigo NVARCHAR(15),Descritivo NVARCHAR(255),Qtd Money,"
         sSql += " PUnitario Decimal(18, 2),Desconto Decimal(18, 2), p Int,Faturar Int)"
 
         sSql += " INSERT INTO #TempTable"

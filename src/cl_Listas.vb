@@ -23,6 +23,7 @@ Public Class cl_Listas
                 sCodigo = Registo.GetValue("Código").ToString()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Assistências")
             sCodigo = ""
         End Try
         oSel = Nothing
@@ -51,6 +52,7 @@ Public Class cl_Listas
                 sCodigo = Registo.GetValue("Código").ToString()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Assistências")
             sCodigo = ""
         End Try
         oSel = Nothing
@@ -78,6 +80,7 @@ Public Class cl_Listas
                 sCodigo = Registo.GetValue("NoSérie").ToString()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Assistências")
             sCodigo = ""
         End Try
         oSel = Nothing
@@ -105,6 +108,7 @@ Public Class cl_Listas
                 sCodigo = Registo.GetValue("Código").ToString()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Assistências")
             sCodigo = ""
         End Try
         oSel = Nothing
@@ -142,6 +146,7 @@ Public Class cl_Listas
                 sCodigo = Registo.GetValue("Ordem").ToString()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Assistências")
             sCodigo = ""
         End Try
         oSel = Nothing
@@ -170,6 +175,7 @@ Public Class cl_Listas
                 sCodigo = Registo.GetValue("Artigo").ToString()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Assistências")
             sCodigo = ""
         End Try
         oSel = Nothing
@@ -197,6 +203,7 @@ Public Class cl_Listas
                 sCodigo = Registo.GetValue("Descritor").ToString()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Assistências")
             sCodigo = ""
         End Try
         oSel = Nothing
@@ -225,6 +232,7 @@ Public Class cl_Listas
                 sCodigo = Registo.GetValue("Barras").ToString()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Assistências")
             sCodigo = ""
         End Try
         oSel = Nothing

@@ -36,12 +36,15 @@ Public Module Apoio
         Return New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString}.ExecutaSql(sSql)
     End Function
 
-    ''' <summary>Runs the steps once the form is shown, then closes it if they left it open.</summary>
+    ''' <summary>Runs the steps once the form is shown, then closes it if they left it open; a failed step fails the test.</summary>
     Public Sub Abre(ByVal f As Form, ByVal passos As Action)
+        Dim erro As Exception = Nothing
         AddHandler f.Shown, Sub()
                                 f.BeginInvoke(Sub()
                                                   Try
                                                       passos()
+                                                  Catch ex As Exception
+                                                      erro = ex
                                                   Finally
                                                       If f.Visible Then f.Close()
                                                   End Try
@@ -49,6 +52,7 @@ Public Module Apoio
                             End Sub
         Responde()
         f.ShowDialog()
+        If erro IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(erro).Throw()
     End Sub
 
     ''' <summary>Raises a control's protected On... event method, as Windows Forms does for input.</summary>

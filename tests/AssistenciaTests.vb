@@ -142,6 +142,30 @@ Public Class AssistenciaTests
         Assert.That(oDados.LerArtArm("DISCO1T", "A1").Rows(0)("Stock"), [Is].EqualTo(2D))
     End Sub
 
+    ' A delete the database refuses is told; the order keeps its client.
+    <Test> Public Sub Anular_FalhaAvisaEGuardaOCliente()
+        Dim lNumero = NovaOrdem()
+        Executa("CREATE TRIGGER recusa BEFORE DELETE ON isi_ELBEREN_Ordem_Cab FOR EACH ROW SIGNAL SQLSTATE '45000'")
+        Respostas.Enqueue(DialogResult.Yes)
+        Dim f As New FrmAssistencia With {.bNovaOrdem = False, .inNumero = lNumero}
+        Abre(f, Sub() f.bt_Anular.PerformClick())
+        Assert.That(Mensagens.Last(), Does.Contain("Erro na anulação"))
+        Assert.That(oDados.LerCliente_ATI(lNumero).Rows.Count, [Is].EqualTo(1))
+    End Sub
+
+    ' The walk-in client's details typed by hand stay when the client box is passed again.
+    <Test> Public Sub ConsumidorFinal_DadosEscritosFicam()
+        Dim f As New FrmAssistencia With {.bNovaOrdem = True, .inNumero = 0}
+        Abre(f, Sub()
+                    Escreve(f, f.Tb_Cliente, "CF", f.Tb_NomeCli)
+                    Assert.That(Mensagens.Last(), Does.Contain("Consumidor Final"))
+                    f.Tb_NomeCli.Text = "João Lopes"
+                    f.Tb_Cliente.Focus()
+                    f.Tb_NomeCli.Focus()
+                    Assert.That(f.Tb_NomeCli.Text, [Is].EqualTo("João Lopes"))
+                End Sub)
+    End Sub
+
     Private Function Vista(ByVal g As Syncfusion.Windows.Forms.Grid.Grouping.GridGroupingControl) As DataGridView
         Return CType(g.Controls(0), DataGridView)
     End Function

@@ -26,6 +26,21 @@ Public Class ConfiguracaoTests
                     f.Bt_Conf.PerformClick()
                 End Sub)
         Assert.That(New Cl_Dados().LerParametros(1).Rows(0)("Setor"), [Is].EqualTo("S2"))
+        ' a write or a delete the database refuses is told, and the form stays open
+        Executa("CREATE TRIGGER recusa_upd BEFORE UPDATE ON isi_ELBEREN_Parametros FOR EACH ROW SIGNAL SQLSTATE '45000'")
+        Executa("CREATE TRIGGER recusa_del BEFORE DELETE ON isi_ELBEREN_Parametros FOR EACH ROW SIGNAL SQLSTATE '45000'")
+        Respostas.Enqueue(DialogResult.OK) : Respostas.Enqueue(DialogResult.Yes)
+        f = New FrmParametros
+        Abre(f, Sub()
+                    f.Tb_Setor.Text = "S3"
+                    f.Bt_Conf.PerformClick()
+                    Assert.That(Mensagens.Last(), Does.Contain("Erro na gravação dos Parâmetros"))
+                    Assert.That(f.Visible, [Is].True)
+                    f.bt_Anular.PerformClick()
+                    Assert.That(f.Visible, [Is].True)
+                End Sub)
+        Assert.That(New Cl_Dados().LerParametros(1).Rows(0)("Setor"), [Is].EqualTo("S2"))
+        Executa("DROP TRIGGER recusa_upd") : Executa("DROP TRIGGER recusa_del")
         Respostas.Enqueue(DialogResult.Yes)
         f = New FrmParametros
         Abre(f, Sub() f.bt_Anular.PerformClick())
@@ -65,8 +80,16 @@ Public Class ConfiguracaoTests
                     f.Tb_codigo.Text = "tec1"
                     f.tb_nome.Focus()
                     Assert.That(f.tb_password.Text, [Is].EqualTo("segredo1"))
+                    ' a save the database refuses is told, and leaves the user as it was
+                    Executa("CREATE TRIGGER recusa BEFORE INSERT ON isi_Utilizadores_EXT FOR EACH ROW SIGNAL SQLSTATE '45000'")
                     f.tb_nome.Text = "Carla Silva"
                     f.Bt_Conf.PerformClick()
+                    Assert.That(Mensagens.Last(), Does.Contain("Erro na gravação do Utilizador"))
+                    Assert.That(f.tb_nome.Text, [Is].EqualTo("Carla Silva"))
+                    Assert.That(New Cl_Utilizadores().Ler("tec1").Rows(0)("Nome"), [Is].EqualTo("Carla Técnica"))
+                    Executa("DROP TRIGGER recusa")
+                    f.Bt_Conf.PerformClick()
+                    Assert.That(New Cl_Utilizadores().Ler("tec1").Rows(0)("Nome"), [Is].EqualTo("Carla Silva"))
                     Respostas.Enqueue(DialogResult.Yes)
                     f.Tb_codigo.Focus()
                     f.Tb_codigo.Text = "tec1"
@@ -93,7 +116,7 @@ Public Class ConfiguracaoTests
         Assert.That(sCaixa, Does.Contain("From: oficina@example.com"))
         Assert.That(sCaixa, Does.Contain("To: ana@example.com, bruno@example.com"))
         Assert.That(sCaixa, Does.Contain("Texto do aviso"))
-        Call New Cl_EnviarMail().Enviar("oficina@example.com", "ana@example.com", "x", "y", "", "", sErro, "conta", "pw", "2525", "127.0.0.1", "", "1")
+        Assert.That(New Cl_EnviarMail().Enviar("oficina@example.com", "ana@example.com", "x", "y", "", "", sErro, "conta", "pw", "2525", "127.0.0.1", "", "1"), [Is].False)
         Assert.That(sErro, Does.Contain("license"))
     End Sub
 

@@ -4,9 +4,9 @@ Public Class ListasTests
         NovaBase("t_listas")
         Executa("INSERT INTO isi_Utilizadores VALUES ('tec2', 'Bruno Técnico', '', '', 0)")
         ' 1: admin's, pending; 2: late (due yesterday, state 1); 3: finished; 4: closed, with lines
-        Executa("INSERT INTO isi_ELBEREN_Ordem_Cab (NoOrdem, Data, Equipamento, Cliente, Tecnico, Estado, Prioridade, Trabalhos, DataPrevista, LocalEquip, RefCli) VALUES " &
-                "(1, '2026-12-01', 'NS1', 'C001', 'admin', 0, 1, '', NULL, 'Loja', 'R1'), (2, '2026-12-02', 'NS2', 'C002', 'tec2', 1, 2, '', DATE_SUB(CURDATE(), INTERVAL 1 DAY), 'Oficina', 'R2')," &
-                "(3, '2026-12-03', 'NS1', 'C001', 'tec2', 3, 0, 'SEM REPARAÇÃO', NULL, 'Loja', ''), (4, '2026-12-04', 'NS2', 'C002', 'admin', 4, 0, '', NULL, 'Loja', ''), (5, '2026-12-05', 'NS2', 'C002', 'admin', 4, 0, '', NULL, 'Loja', '')")
+        Executa("INSERT INTO isi_ELBEREN_Ordem_Cab (NoOrdem, Data, Equipamento, Cliente, Tecnico, Estado, Prioridade, Trabalhos, DataPrevista, LocalEquip, RefCli, Garantia, Avaria, EstadoEquip, Acessorios, Obs) VALUES " &
+                "(1, '2026-12-01', 'NS1', 'C001', 'admin', 0, 1, '', NULL, 'Loja', 'R1', 0, '', '', '', ''), (2, '2026-12-02', 'NS2', 'C002', 'tec2', 1, 2, '', DATE_SUB(CURDATE(), INTERVAL 1 DAY), 'Oficina', 'R2', 0, '', '', '', '')," &
+                "(3, '2026-12-03', 'NS1', 'C001', 'tec2', 3, 0, 'SEM REPARAÇÃO', NULL, 'Loja', '', 0, '', '', '', ''), (4, '2026-12-04', 'NS2', 'C002', 'admin', 4, 0, '', NULL, 'Loja', '', 0, '', '', '', ''), (5, '2026-12-05', 'NS2', 'C002', 'admin', 4, 0, '', NULL, 'Loja', '', 0, '', '', '', '')")
         Executa("INSERT INTO isi_ELBEREN_Equipamentos (NS, Descr, Modelo, Marca) VALUES ('NS1', 'Portátil', 'X1', 'M'), ('NS2', 'Impressora', 'P9', 'M')")
         Executa("INSERT INTO isi_ELBEREN_Clientes (NoOrdem, Cliente, Nome) VALUES (1, 'C001', 'Ana Sousa'), (2, 'C002', 'Bruno Costa'), (4, 'C002', 'Bruno Costa')")
         Executa("INSERT INTO isi_ELBEREN_Ordens_Opera (NoOrdem, Descritor, Qtd, PUnitario, Desconto, Faturar, PCusto) VALUES (4, 'MO', 2, 50, 0, -1, 20)")
@@ -70,6 +70,12 @@ Public Class ListasTests
                         If Not a.Handled Then f.Tb_Numero.AppendText(c)
                     Next
                     Assert.That(f.Tb_Numero.Text, [Is].EqualTo("12"))
+                    ' pasted text that is no number loads the list as an empty box does
+                    f.Tb_Numero.Text = "1 2"
+                    f.dtp_PrData.Value = #12/1/2026#
+                    f.Cb_Estado.SelectedIndex = 6
+                    f.Bt_Carga.PerformClick()
+                    Assert.That(Numeros(f.Grid), [Is].EqualTo({1L, 2L, 3L, 4L, 5L}))
                 End Sub)
     End Sub
 
