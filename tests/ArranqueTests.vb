@@ -1,5 +1,5 @@
 Public Class ArranqueTests
-    ' J1: the start's settings, the catalogue brought to version 7, and the login.
+    ' The start's settings, the catalogue brought to version 7, and the login.
     <Test> Public Sub Arranque_LigaAtualizaCatalogoEValidaLogin()
         NovaBase("t_arranque")
         Assert.That(mySession.ConnectionString, Does.Contain("Database=t_arranque"))

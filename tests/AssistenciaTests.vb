@@ -1,4 +1,4 @@
-' J4: the service order, opened as the program opens it; its messages are answered by the test.
+' The service order, opened as the program opens it; its messages are answered by the test.
 Public Class AssistenciaTests
     Private oDados As New Cl_Dados
 

@@ -8,7 +8,7 @@ Public Class CatalogoTests
         Return If(r.Length = 0, "", r(0)("COLUMN_TYPE").ToString())
     End Function
 
-    ' J9: a fresh ERP database gets every table at its latest layout and version 7.
+    ' A fresh ERP database gets every table at its latest layout and version 7.
     <Test> Public Sub DbUpdate_DeZero_CriaTodasAsTabelas()
         NovaBase("t_cat0")
         For Each t In {"isi_ELBEREN_Clientes", "isi_ELBEREN_Equipamentos", "isi_ELBEREN_Ordem_Cab", "isi_ELBEREN_Ordens_Mat",

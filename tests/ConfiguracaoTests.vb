@@ -1,4 +1,4 @@
-' J6, J7, J8: parameters, users and e-mail.
+' Parameters, users and e-mail.
 Public Class ConfiguracaoTests
     <SetUp> Public Sub Prepara()
         NovaBase("t_config")
@@ -47,7 +47,7 @@ Public Class ConfiguracaoTests
         Assert.That(New Cl_Dados().LerParametros(1).Rows.Count, [Is].EqualTo(0))
     End Sub
 
-    ' J6: with no parameter row yet, the e-mail fields come from ELBEREN.ini and the printer lists are filled.
+    ' With no parameter row yet, the e-mail fields come from ELBEREN.ini and the printer lists are filled.
     <Test> Public Sub FrmParametros_SemLinhaMostraOIniEAsImpressoras()
         Call New Geral.ini With {.FicheiroIni = mySession.FicheiroIni}.Escrever("EMAIL_Clientes", "Assunto", "Assistência", False)
         Dim f As New FrmParametros

@@ -1,4 +1,4 @@
-' J5: Imprimir prints the analysis, header and footer included, to the PDF printer (CUPS-PDF).
+' Imprimir prints the analysis, header and footer included, to the PDF printer (CUPS-PDF).
 Public Class ImpressaoTests
     <Test> Public Sub FrmAnalise_ImprimeCabecalhoLinhasERodape()
         NovaBase("t_imprime")

@@ -1,4 +1,4 @@
-' J2, J3, J5: the main window's lists, the order list, the analyses and a pick list.
+' The main window's lists, the order list, the analyses and a pick list.
 Public Class ListasTests
     <SetUp> Public Sub Prepara()
         NovaBase("t_listas")
@@ -60,7 +60,7 @@ Public Class ListasTests
                 End Sub)
     End Sub
 
-    ' J3: a space typed into Número is refused, as a letter is, so Carregar gets a number.
+    ' A space typed into Número is refused, as a letter is, so Carregar gets a number.
     <Test> Public Sub FrmListaOrdens_NumeroRecusaEspacos()
         Dim f As New FrmListaOrdens
         Abre(f, Sub()
@@ -79,7 +79,7 @@ Public Class ListasTests
                 End Sub)
     End Sub
 
-    ' J3: a header click sorts the list by its column, a second one the other way; a double-click opens the order shown.
+    ' A header click sorts the list by its column, a second one the other way; a double-click opens the order shown.
     <Test> Public Sub FrmListaOrdens_OrdenaPeloCabecalhoEAbreAMostrada()
         Dim iAberta As Long
         AoAbrir("Assistência") = Sub(j)
