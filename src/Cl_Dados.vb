@@ -83,11 +83,11 @@ Public Class Cl_Dados
         Return dt
     End Function
 
-    Public Function TemArquivo(ByVal sC As String) As DataTable
+    Public Function TemArquivo(ByVal sCodEntidade As String) As DataTable
         Dim sSql As String = String.Empty
         sSql = "SELECT Top 1 CodEntidade "
         sSql &= "From isi_ELBEREN_ArquivoFicheiros "
-        sSql = sSql & " WHERE (CodEntidade = '" & TextoSql(sC) & "') "
+        sSql = sSql & " WHERE (CodEntidade = '" & TextoSql(sCodEntidade) & "') "
 
         Dim cDados As New Geral.AcessoDados
         cDados.ConectionString = mySession.ConnectionString.ToString
@@ -361,11 +361,11 @@ Public Class Cl_Dados
         Return dt
     End Function
 
-    Public Function LerArtigo(ByVal sArm As String) As DataTable
+    Public Function LerArtigo(ByVal sArt As String) As DataTable
         Dim sSql As String = String.Empty
         sSql = "Select  * "
         sSql = sSql & " From Artigos As a "
-        sSql = sSql & " where a.Codigo='" & TextoSql(sArm) & "' "
+        sSql = sSql & " where a.Codigo='" & TextoSql(sArt) & "' "
 
         Dim cDados As New Geral.AcessoDados
         cDados.ConectionString = mySession.ConnectionString.ToString
@@ -375,11 +375,11 @@ Public Class Cl_Dados
         Return dt
     End Function
 
-    Public Function LerArmazem(ByVal sArt As String) As DataTable
+    Public Function LerArmazem(ByVal sArm As String) As DataTable
         Dim sSql As String = String.Empty
         sSql = "Select  * "
         sSql = sSql & " From Armazens As a "
-        sSql = sSql & " where a.Codigo='" & TextoSql(sArt) & "' "
+        sSql = sSql & " where a.Codigo='" & TextoSql(sArm) & "' "
 
         Dim cDados As New Geral.AcessoDados
         cDados.ConectionString = mySession.ConnectionString.ToString
@@ -859,29 +859,29 @@ Public Class Cl_Dados
     ''' number is written as an N'' literal and SQL Server converts it for the comparison.
     ''' </summary>
     Public Function PreparaApagarLinhaOpera(ByVal lIndice As Long, ByRef sqlLista As List(Of String)) As Boolean
-        Dim scdigo As String = String.Empty
+        Dim sSql As String = String.Empty
 
-        scdigo = "DELETE FROM isi_ELBEREN_Ordens_Opera WHERE (Id = N'" & lIndice & "')"
+        sSql = "DELETE FROM isi_ELBEREN_Ordens_Opera WHERE (Id = N'" & lIndice & "')"
 
-        sqlLista.Add(scdigo)
+        sqlLista.Add(sSql)
         Return True
     End Function
 
     Public Function PreparaApagarLinhaMat(ByVal lIndice As Long, ByRef sqlLista As List(Of String)) As Boolean
-        Dim scdigo As String = String.Empty
+        Dim sSql As String = String.Empty
 
-        scdigo = "DELETE FROM isi_ELBEREN_Ordens_Mat WHERE (Id = N'" & lIndice & "')"
+        sSql = "DELETE FROM isi_ELBEREN_Ordens_Mat WHERE (Id = N'" & lIndice & "')"
 
-        sqlLista.Add(scdigo)
+        sqlLista.Add(sSql)
         Return True
     End Function
 
     Public Function PreparaApagarLinhaExt(ByVal lIndice As Long, ByRef sqlLista As List(Of String)) As Boolean
-        Dim scdigo As String = String.Empty
+        Dim sSql As String = String.Empty
 
-        scdigo = "DELETE FROM isi_ELBEREN_ServicoExterno WHERE (Id = N'" & lIndice & "')"
+        sSql = "DELETE FROM isi_ELBEREN_ServicoExterno WHERE (Id = N'" & lIndice & "')"
 
-        sqlLista.Add(scdigo)
+        sqlLista.Add(sSql)
         Return True
     End Function
 

@@ -49,16 +49,16 @@ Public Class Cl_EnviarMail
                     myMessage.Attachments.Add(attachment)
                 End If
                 myMessage.DeliveryNotificationOptions = Net.Mail.DeliveryNotificationOptions.OnFailure
-                Dim SMPTclient As SmtpClient
-                SMPTclient = New SmtpClient
-                With SMPTclient
+                Dim SMTPclient As SmtpClient
+                SMTPclient = New SmtpClient
+                With SMTPclient
                     .Credentials = New System.Net.NetworkCredential(sEmailEmissorSMTP, sPasswordSMTP) 'Username and password of your mail server 
                     .Port = CInt(sPortaSMTP)
                     .EnableSsl = False
                     .Host = sServidorSMTP
                 End With
                 myMessage.IsBodyHtml = True
-                SMPTclient.Send(myMessage)
+                SMTPclient.Send(myMessage)
                 sErro = ""
                 Return True
             End Using

@@ -20,7 +20,7 @@ Partial Public Class FrmAssistencia
     ''' Read once when the form is created, so a later change to regional settings is not picked up.
     ''' </summary>
     Dim DecimalSeparator As String = Application.CurrentCulture.NumberFormat.NumberDecimalSeparator()
-    Dim IgnoraKeydows As Boolean = False
+    Dim IgnoraKeyDown As Boolean = False
     Dim bAlterar As Boolean = False
     Dim myQueroSair As Boolean = False
     ''' <summary>

@@ -10,14 +10,14 @@ Partial Public Class FrmAssistencia
 
 
     ''' <summary>
-    ''' Header, equipment, line and client writes are collected in oWhere and committed together at
+    ''' Header, equipment, line and client writes are collected in sqlLista and committed together at
     ''' the end. Consumption documents are created by GravaConsumos before that commit, and
     ''' documents of removed material lines are deleted through mDocCom. Neither goes through
-    ''' oWhere, which is why a failed commit lists documents to cancel by hand.
+    ''' sqlLista, which is why a failed commit lists documents to cancel by hand.
     ''' </summary>
     Private Sub Bt_Conf_Click(sender As Object, e As EventArgs) Handles Bt_Conf.Click
 
-        Dim oWhere As New List(Of String)
+        Dim sqlLista As New List(Of String)
         Dim oTable As DataTable
         Dim lNumero As Long
         ' i and k are Short, so record counts and array bounds above 32,767 overflow.
@@ -133,7 +133,7 @@ Partial Public Class FrmAssistencia
             oLinha("Acessorios") = Tb_Acess.Text
             oLinha("RefCli") = Tb_RefCli.Text
             oTable.Rows.Add(oLinha)
-            oDados.PreparaOrdemCab_Inserir(oTable, oWhere)
+            oDados.PreparaOrdemCab_Inserir(oTable, sqlLista)
 
         Else
             oTable.Rows(0)("Data") = Dtp_DtEntrada.Value
@@ -181,7 +181,7 @@ Partial Public Class FrmAssistencia
             oTable.Rows(0)("Prioridade") = cb_Prior.SelectedIndex
             oTable.Rows(0)("Acessorios") = Tb_Acess.Text
             oTable.Rows(0)("RefCli") = Tb_RefCli.Text
-            oDados.PreparaOrdemCab_Update(oTable, oWhere, lNumero)
+            oDados.PreparaOrdemCab_Update(oTable, sqlLista, lNumero)
 
         End If
 
@@ -195,7 +195,7 @@ Partial Public Class FrmAssistencia
             oLinha("Marca") = Tb_Marca.Text
             oLinha("Modelo") = Tb_Modelo.Text
             oTable.Rows.Add(oLinha)
-            oDados.PreparaEquip_Inserir(oTable, oWhere)
+            oDados.PreparaEquip_Inserir(oTable, sqlLista)
         End If
 
         'Ver se tem linha operacionais
@@ -228,7 +228,7 @@ Partial Public Class FrmAssistencia
                     oLinha("PCusto") = RotinasBase.TransformaEmDouble(oRecord.GetValue("PCusto").ToString)
                     oLinha("Equipamento") = tb_Equip.Text
                     oTable.Rows.Add(oLinha)
-                    oDados.PreparaLinhaOpera_Inserir(oTable, oWhere)
+                    oDados.PreparaLinhaOpera_Inserir(oTable, sqlLista)
                 Else
                     oTable.Rows(0)("Descritor") = oRecord.GetValue("Descritor").ToString
                     oTable.Rows(0)("Descritivo") = oRecord.GetValue("Descritivo").ToString
@@ -240,7 +240,7 @@ Partial Public Class FrmAssistencia
                     oTable.Rows(0)("PCusto") = RotinasBase.TransformaEmDouble(oRecord.GetValue("PCusto").ToString)
                     oTable.Rows(0)("Equipamento") = tb_Equip.Text
 
-                    oDados.PreparaLinhaOpera_Update(oTable, oWhere, RotinasBase.TransformaEmLong(Me.Tb_Numero.Text), RotinasBase.TransformaEmLong(oRecord.GetValue("Id")))
+                    oDados.PreparaLinhaOpera_Update(oTable, sqlLista, RotinasBase.TransformaEmLong(Me.Tb_Numero.Text), RotinasBase.TransformaEmLong(oRecord.GetValue("Id")))
                 End If
             End If
         Next
@@ -249,7 +249,7 @@ Partial Public Class FrmAssistencia
         i = UBound(RegistosAApagar_Ope)
         If i > 0 Then
             For k = 1 To i
-                oDados.PreparaApagarLinhaOpera(RegistosAApagar_Ope(k), oWhere)
+                oDados.PreparaApagarLinhaOpera(RegistosAApagar_Ope(k), sqlLista)
             Next
         End If
 
@@ -298,7 +298,7 @@ Partial Public Class FrmAssistencia
                     End If
 
                     oTable.Rows.Add(oLinha)
-                    oDados.PreparaLinhaMat_Inserir(oTable, oWhere)
+                    oDados.PreparaLinhaMat_Inserir(oTable, sqlLista)
                 Else
                     oTable.Rows(0)("Arm") = oRecord.GetValue("Arm").ToString
                     oTable.Rows(0)("Artigo") = oRecord.GetValue("Artigo").ToString
@@ -315,14 +315,14 @@ Partial Public Class FrmAssistencia
                         oTable.Rows(0)("DocConsumo") = vNumDoc(i)
                     End If
 
-                    oDados.PreparaLinhaMat_Update(oTable, oWhere, RotinasBase.TransformaEmLong(Me.Tb_Numero.Text), RotinasBase.TransformaEmLong(oRecord.GetValue("Id")))
+                    oDados.PreparaLinhaMat_Update(oTable, sqlLista, RotinasBase.TransformaEmLong(Me.Tb_Numero.Text), RotinasBase.TransformaEmLong(oRecord.GetValue("Id")))
                 End If
             End If
         Next
         i = UBound(RegistosAApagar_Mat)
         If i > 0 Then
             For k = 1 To i
-                oDados.PreparaApagarLinhaMat(RegistosAApagar_Mat(k), oWhere)
+                oDados.PreparaApagarLinhaMat(RegistosAApagar_Mat(k), sqlLista)
                 'Se tipo 2 então vai buscar Nº Documento e anula doc
                 If ConsumosAApagar(k) > "" Then
                     Dim vDoc() As String
@@ -364,7 +364,7 @@ Partial Public Class FrmAssistencia
                     oLinha("ValorCusto") = RotinasBase.TransformaEmDouble(oRecord.GetValue("ValorCusto").ToString)
                     oLinha("Equipamento") = tb_Equip.Text
                     oTable.Rows.Add(oLinha)
-                    oDados.PreparaLinhaExterno_Inserir(oTable, oWhere)
+                    oDados.PreparaLinhaExterno_Inserir(oTable, sqlLista)
                 Else
                     oTable.Rows(0)("Fornec") = oRecord.GetValue("Fornec").ToString
                     oTable.Rows(0)("Descritor") = oRecord.GetValue("Descritor").ToString
@@ -373,7 +373,7 @@ Partial Public Class FrmAssistencia
                     oTable.Rows(0)("ValorCusto") = RotinasBase.TransformaEmDouble(oRecord.GetValue("ValorCusto").ToString)
                     oTable.Rows(0)("Faturar") = oRecord.GetValue("Faturar").ToString
                     oTable.Rows(0)("Equipamento") = tb_Equip.Text
-                    oDados.PreparaLinhaExterno_Update(oTable, oWhere, RotinasBase.TransformaEmLong(Me.Tb_Numero.Text), RotinasBase.TransformaEmLong(oRecord.GetValue("Id")))
+                    oDados.PreparaLinhaExterno_Update(oTable, sqlLista, RotinasBase.TransformaEmLong(Me.Tb_Numero.Text), RotinasBase.TransformaEmLong(oRecord.GetValue("Id")))
                 End If
             End If
         Next
@@ -381,7 +381,7 @@ Partial Public Class FrmAssistencia
         i = UBound(RegistosAApagar_Ext)
         If i > 0 Then
             For k = 1 To i
-                oDados.PreparaApagarLinhaExt(RegistosAApagar_Ext(k), oWhere)
+                oDados.PreparaApagarLinhaExt(RegistosAApagar_Ext(k), sqlLista)
             Next
         End If
 
@@ -403,7 +403,7 @@ Partial Public Class FrmAssistencia
             oLinha("NIF") = Tb_NIF.Text
             oLinha("Contacto") = tb_Contacto.Text
             oTable.Rows.Add(oLinha)
-            oDados.PreparaCliente_ATI_Inserir(oTable, oWhere)
+            oDados.PreparaCliente_ATI_Inserir(oTable, sqlLista)
         Else
             oTable.Rows(0)("NoOrdem") = lNumero
             oTable.Rows(0)("Cliente") = Tb_Cliente.Text
@@ -417,15 +417,14 @@ Partial Public Class FrmAssistencia
             oTable.Rows(0)("eMail") = Tb_Mail.Text
             oTable.Rows(0)("NIF") = Tb_NIF.Text
             oTable.Rows(0)("Contacto") = tb_Contacto.Text
-            oDados.PreparaCliente_ATI_Update(oTable, oWhere, lNumero)
+            oDados.PreparaCliente_ATI_Update(oTable, sqlLista, lNumero)
         End If
 
-        ' bgravar is used only as a flag for "there is something to report".
-        Dim bgravar As Boolean = False
+        Dim bAvisar As Boolean = False
 
-        ' This commits every statement queued in oWhere, including the deletions queued after the
+        ' This commits every statement queued in sqlLista, including the deletions queued after the
         ' saves.
-        If oDados.GravaemTransacao(oWhere) Then
+        If oDados.GravaemTransacao(sqlLista) Then
             If bNovaOrdem Then
                 MsgBox("Foi criada a Assistência Número " & lNumero, MsgBoxStyle.Information, "Assistências")
             End If
@@ -433,33 +432,33 @@ Partial Public Class FrmAssistencia
             ' verifica se existem documentos para anular manualmente
             i = UBound(vNumDoc)
             ' UBound must be above 0, because index 0 is never listed here. Only non-empty entries
-            ' are added, and bgravar only marks that there is something to report.
+            ' are added.
             If i > 0 Then
                 msg = "Erro na gravação!" & vbCrLf & "Deve anular manualmente os seguintes documentos."
                 For k = 1 To i
                     If vNumDoc(k) > "" Then
                         msg = msg & vNumDoc(k) & vbCrLf
-                        bgravar = True
+                        bAvisar = True
                     End If
                 Next
-                If bgravar Then
+                If bAvisar Then
                     MsgBox(msg, MsgBoxStyle.Critical, "Assistências")
                 End If
             End If
         End If
         ' This report is shown whether or not the commit succeeded. It lists the non-empty
         ' vTipoDoc entries from index 1.
-        bgravar = False
+        bAvisar = False
         i = UBound(vTipoDoc)
         If i > 0 Then
             msg = "Erro na gravação!" & vbCrLf & "Não foram gravados os Consumos para os Artigos." & vbCrLf & "Deve verificar e tornar a gravar"
             For k = 1 To i
                 If vTipoDoc(k) > "" Then
                     msg = msg & vTipoDoc(k) & vbCrLf
-                    bgravar = True
+                    bAvisar = True
                 End If
             Next
-            If bgravar Then
+            If bAvisar Then
                 MsgBox(msg, MsgBoxStyle.Critical, "Assistências")
             End If
         End If

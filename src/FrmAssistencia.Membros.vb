@@ -25,7 +25,7 @@ Partial Public Class FrmAssistencia
             sSerieFT = TransformaEmString(r("SerieFt"))
             sTpDocOrc = TransformaEmString(r("TpDocOrc"))
             sSerieOrc = TransformaEmString(r("SerieOrc"))
-            lCustoHora = TransformaEmDouble(r("CustoHora"))
+            dCustoHora = TransformaEmDouble(r("CustoHora"))
             bFacDetalhe = TransformaEmInteiro(r("Detalhe")) = 1
             iTipoPreco = TransformaEmInteiro(r("TipoPreco"))
             sCLMail = TransformaEmString(r("CLMail"))
@@ -92,7 +92,7 @@ Partial Public Class FrmAssistencia
 
     Private Sub FrmAssistencia_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' While a grid is being edited Enter and Escape belong to the grid.
-        If IgnoraKeydows Then Exit Sub
+        If IgnoraKeyDown Then Exit Sub
         If e.KeyData = Keys.Enter Then
             e.SuppressKeyPress = True
             SendKeys.Send("{TAB}")
@@ -104,11 +104,11 @@ Partial Public Class FrmAssistencia
     End Sub
 
     Private Sub Grelhas_Enter(sender As Object, e As EventArgs) Handles Grid_Opera.Enter, Grid_Materiais.Enter, Grid_Externo.Enter
-        IgnoraKeydows = True
+        IgnoraKeyDown = True
     End Sub
 
     Private Sub Grelhas_Leave(sender As Object, e As EventArgs) Handles Grid_Opera.Leave, Grid_Materiais.Leave, Grid_Externo.Leave
-        IgnoraKeydows = False
+        IgnoraKeyDown = False
     End Sub
 
     Private Sub Tb_Cliente_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Tb_Cliente.KeyPress
@@ -377,10 +377,10 @@ Partial Public Class FrmAssistencia
         If MsgBox("Confirma a anulação da Assistência? ", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Assistências") = MsgBoxResult.Yes Then
             ' The order's lines go with it, all or none.
             Dim lNumero As Long = TransformaEmLong(Tb_Numero.Text)
-            Dim oWhere As New List(Of String)
-            For Each r As DataRow In oDados.LerOpera(lNumero).Rows : oDados.PreparaApagarLinhaOpera(TransformaEmLong(r("Id")), oWhere) : Next
+            Dim sqlLista As New List(Of String)
+            For Each r As DataRow In oDados.LerOpera(lNumero).Rows : oDados.PreparaApagarLinhaOpera(TransformaEmLong(r("Id")), sqlLista) : Next
             For Each r As DataRow In oDados.LerMaterial(lNumero).Rows
-                oDados.PreparaApagarLinhaMat(TransformaEmLong(r("Id")), oWhere)
+                oDados.PreparaApagarLinhaMat(TransformaEmLong(r("Id")), sqlLista)
                 ' a consumed line's document is deleted, as Bt_Conf_Click does, so its stock returns
                 If TransformaEmString(r("DocConsumo")) > "" Then
                     Dim vDoc() As String = Split(TransformaEmString(r("DocConsumo")), "/")
@@ -388,8 +388,8 @@ Partial Public Class FrmAssistencia
                     mDocCom.Delete(vDoc(0), vDoc(3), vDoc(1), vDoc(2))
                 End If
             Next
-            For Each r As DataRow In oDados.LerServExterno(lNumero).Rows : oDados.PreparaApagarLinhaExt(TransformaEmLong(r("Id")), oWhere) : Next
-            If oDados.GravaemTransacao(oWhere) AndAlso oDados.AnulaAssistencia(lNumero) AndAlso oDados.AnulaCliente_ATI(lNumero) Then
+            For Each r As DataRow In oDados.LerServExterno(lNumero).Rows : oDados.PreparaApagarLinhaExt(TransformaEmLong(r("Id")), sqlLista) : Next
+            If oDados.GravaemTransacao(sqlLista) AndAlso oDados.AnulaAssistencia(lNumero) AndAlso oDados.AnulaCliente_ATI(lNumero) Then
                 bt_sair_Click(sender, e)
             Else
                 MsgBox("Erro na anulação da Assistência!", MsgBoxStyle.Critical, "Assistências")

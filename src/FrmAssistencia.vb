@@ -77,10 +77,7 @@ Partial Public Class FrmAssistencia
     Dim sArmazem As String
     Dim sSetor As String
     Dim sDescArtigo As String
-    ''' <summary>
-    ''' The type is Decimal, so lCustoHora keeps fractional amounts such as 12.50 exactly.
-    ''' </summary>
-    Dim lCustoHora As Decimal
+    Dim dCustoHora As Decimal
     Dim bFacDetalhe As Boolean
 
 

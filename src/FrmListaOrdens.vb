@@ -103,10 +103,10 @@ Public Class FrmListaOrdens
     End Sub
     Sub CarregaOrdens()
         Dim dt As DataTable
-        Dim snome As String
+        Dim sCliente As String
         Dim lnumero As Long
 
-        snome = Me.Tb_Cliente.Text
+        sCliente = Me.Tb_Cliente.Text
         ' An empty number box, or pasted text that is no number, is sent as 0; the KeyPress handler
         ' below drops letters, punctuation, symbols and white space typed into it.
         If Me.Tb_Numero.Text = "" Then
@@ -117,7 +117,7 @@ Public Class FrmListaOrdens
 
         ' Dates go out as yyyy-MM-dd no matter how the pickers show them, and the blank technician
         ' row sends an empty code.
-        dt = oDados.LerOrdens(Me.Cb_Estado.SelectedIndex, Format(Me.dtp_PrData.Value, "yyyy-MM-dd"), Format(Me.dtp_UltData.Value, "yyyy-MM-dd"), lnumero, snome, Me.Cb_TecResol.SelectedValue, Me.Tb_Local.Text, Me.Tb_RefCliente.Text, Me.Tb_Equip.Text, Me.Tb_Modelo.Text)
+        dt = oDados.LerOrdens(Me.Cb_Estado.SelectedIndex, Format(Me.dtp_PrData.Value, "yyyy-MM-dd"), Format(Me.dtp_UltData.Value, "yyyy-MM-dd"), lnumero, sCliente, Me.Cb_TecResol.SelectedValue, Me.Tb_Local.Text, Me.Tb_RefCliente.Text, Me.Tb_Equip.Text, Me.Tb_Modelo.Text)
         ' An empty result hides the grid instead of showing an empty table; the old rows stay
         ' bound but hidden.
         If dt.Rows.Count > 0 Then

@@ -8,7 +8,7 @@ Public Class FrmMain
     Inherits System.Windows.Forms.Form
     Dim oDados As New Cl_Dados
 
-    Friend WithEvents Menu As New MenuStrip
+    Friend WithEvents Mn_Principal As New MenuStrip
     Friend WithEvents Mn_Nova As New ToolStripMenuItem("&Nova Assistência")
     Friend WithEvents Mn_Lista As New ToolStripMenuItem("&Lista de Assistências")
     Friend WithEvents Mn_Analises As New ToolStripMenuItem("A&nálises")
@@ -25,7 +25,7 @@ Public Class FrmMain
         Me.Text = "ELBEREN - Assistências"
         Me.ClientSize = New Size(1180, 690)
         Me.StartPosition = FormStartPosition.CenterScreen
-        Menu.Items.AddRange(New ToolStripItem() {Mn_Nova, Mn_Lista, Mn_Analises, Mn_Parametros, Mn_Utilizadores, Mn_Sair})
+        Mn_Principal.Items.AddRange(New ToolStripItem() {Mn_Nova, Mn_Lista, Mn_Analises, Mn_Parametros, Mn_Utilizadores, Mn_Sair})
         Dim sAnalises() As String = {"Assistências por &Data", "Assistências por &Técnico", "Assistências por &Estado", "Assistências &Venda/Custo"}
         For i = 0 To 3
             Dim iTipo As Short = i + 1
@@ -40,8 +40,8 @@ Public Class FrmMain
         Next
         Cb_Estado.Items.AddRange(New Object() {"Pendente", "Orçamento", "Aguarda Peças", "Terminada", "Encerrada", "Todas"})
         Me.Controls.Add(New Label With {.Text = "Estado", .Location = New Point(10, 35), .AutoSize = True})
-        Me.Controls.AddRange(New Control() {Painel, Cb_Estado, Menu})
-        Me.MainMenuStrip = Menu
+        Me.Controls.AddRange(New Control() {Painel, Cb_Estado, Mn_Principal})
+        Me.MainMenuStrip = Mn_Principal
     End Sub
 
     Private Sub FrmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load

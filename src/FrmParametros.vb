@@ -224,13 +224,12 @@ Public Class FrmParametros
     End Sub
 
     Private Sub bt_Anular_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_Anular.Click
-        Dim Erro As Boolean
-        Erro = False
+        Dim Sucesso As Boolean
+        Sucesso = False
         ' DefaultButton2 makes No the default, so pressing Enter does not clear the settings.
         If MsgBox("Confirma a anulação dos Parâmetros? ", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "") = MsgBoxResult.Yes Then
-            Erro = oDados.ApagarParametros(1)
-            ' The form only closes when ApagarParametros returns True.
-            If Erro Then bt_sair_Click(sender, e)
+            Sucesso = oDados.ApagarParametros(1)
+            If Sucesso Then bt_sair_Click(sender, e)
         End If
     End Sub
 

@@ -81,9 +81,9 @@ Public Class FrmUtilizadores
             Dim cls_Geral As New Geral.Base
             tb_password.Text = cls_Geral.Desencripta(CStr(dtUtil.Rows(0).Item("Password")))
             Tb_Mail.Text = CStr(dtUtil.Rows(0).Item("eMail"))
-            Dim ValorEmDouble As Decimal
-            ValorEmDouble = CDec(RotinasBase.TransformaEmDouble(dtUtil.Rows(0).Item("CustoHora").ToString))
-            Tb_CustoHora.Text = ValorEmDouble.ToString("n2")
+            Dim Valor As Decimal
+            Valor = CDec(RotinasBase.TransformaEmDouble(dtUtil.Rows(0).Item("CustoHora").ToString))
+            Tb_CustoHora.Text = Valor.ToString("n2")
 
         Else
             rsMode = RsTipo.NewRecord
@@ -179,9 +179,9 @@ Public Class FrmUtilizadores
     End Sub
 
     Private Sub Tb_CustoHora_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tb_CustoHora.LostFocus
-        Dim ValorEmDouble As Decimal
-        ValorEmDouble = CDec(RotinasBase.TransformaEmDouble(Tb_CustoHora.Text.ToString))
-        Tb_CustoHora.Text = ValorEmDouble.ToString("n2")
+        Dim Valor As Decimal
+        Valor = CDec(RotinasBase.TransformaEmDouble(Tb_CustoHora.Text.ToString))
+        Tb_CustoHora.Text = Valor.ToString("n2")
     End Sub
 
     Private Sub Tb_CustoHora_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tb_CustoHora.TextChanged

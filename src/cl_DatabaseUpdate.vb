@@ -56,7 +56,7 @@ Public Class cl_DataBaseUpdate
     Private Function Update(sFile As String, iCatalogo As Integer) As Boolean
         Dim bValidado As Boolean
         Dim sLine As String
-        Dim Erro As String = String.Empty
+        Dim sLote As String = String.Empty
 
         Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString.ToString}
 
@@ -68,16 +68,15 @@ Public Class cl_DataBaseUpdate
                 ' The trimmed line must equal "GO" exactly to end a batch. Lines after the last GO
                 ' are collected but never executed.
                 If Trim(sLine) = "GO" Then
-                    bValidado = acessoDados.ExecutaSql(Erro)
-                    Erro = ""
+                    bValidado = acessoDados.ExecutaSql(sLote)
+                    sLote = ""
 
                 ElseIf Trim(sLine) = "" Then
                     Continue Do
                 Else
 
-                    ' Erro holds the batch being built, not an error message, and each kept line
-                    ' ends with a newline.
-                    Erro += sLine + vbNewLine
+                    ' Each line kept in the batch ends with a newline.
+                    sLote += sLine + vbNewLine
                 End If
             Loop
             FileClose(1)
