@@ -123,7 +123,7 @@ Partial Class FrmAnalise
         Me.Grid.Location = New System.Drawing.Point(6, 107)
         Me.Grid.Margin = New System.Windows.Forms.Padding(2, 3, 2, 3)
         Me.Grid.Name = "Grid"
-        Me.Grid.ShowCurrentCellBorderBehavior = CType(4, Syncfusion.Windows.Forms.Grid.GridShowCurrentCellBorder)
+        Me.Grid.ShowCurrentCellBorderBehavior = Syncfusion.Windows.Forms.Grid.GridShowCurrentCellBorder.GrayWhenLostFocus
         Me.Grid.Size = New System.Drawing.Size(1235, 462)
         Me.Grid.TabIndex = 866
         Me.Grid.TableOptions.ShowRecordPlusMinus = True

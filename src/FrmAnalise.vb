@@ -232,7 +232,7 @@ Public Class FrmAnalise
     ''' </summary>
     Public Sub ActGrelha(ByVal Grid As GridGroupingControl, ByVal bPodeAdicionar As Boolean, ByVal bPodeApagar As Boolean, ByVal bPodeEditar As Boolean)
         With Grid
-            .GridVisualStyles = CType(9, Syncfusion.Windows.Forms.GridVisualStyles)
+            .GridVisualStyles = Syncfusion.Windows.Forms.GridVisualStyles.Metro
             .EnableAutoSize = True
 
             ' The fixed 20-pixel rows and header apply to every report that goes through this
@@ -240,11 +240,11 @@ Public Class FrmAnalise
             .Table.DefaultRecordRowHeight = 20
             .Table.DefaultColumnHeaderRowHeight = 20
 
-            .AllowedOptimizations = CType(1, Syncfusion.Grouping.EngineOptimizations)
+            .AllowedOptimizations = Syncfusion.Grouping.EngineOptimizations.DisableCounters
             ' Sorting by header click is off, so rows stay in the order the query returned them.
             .TableOptions.AllowSortColumns = False
             .TableOptions.ListBoxSelectionMode = SelectionMode.One
-            .TableOptions.ListBoxSelectionColorOptions = CType(1, GridListBoxSelectionColorOptions)
+            .TableOptions.ListBoxSelectionColorOptions = GridListBoxSelectionColorOptions.ApplySelectionColor
 
             .TableDescriptor.AllowEdit = bPodeEditar
             .TableDescriptor.AllowNew = bPodeAdicionar
@@ -266,7 +266,7 @@ Public Class FrmAnalise
             ' column named here.
             .DataSource = Nothing
             .DataSource = dtTemp
-            .TableOptions.AllowSelection = CType(129, GridSelectionFlags)
+            .TableOptions.AllowSelection = GridSelectionFlags.Row Or GridSelectionFlags.AlphaBlend
             .TableModel.Options.AlphaBlendSelectionColor = Color.BlueViolet
             .TopLevelGroupOptions.ShowCaption = False
 
@@ -354,7 +354,7 @@ Public Class FrmAnalise
         With Grid
             .DataSource = Nothing
             .DataSource = dtTemp
-            .TableOptions.AllowSelection = CType(129, GridSelectionFlags)
+            .TableOptions.AllowSelection = GridSelectionFlags.Row Or GridSelectionFlags.AlphaBlend
             .TableModel.Options.AlphaBlendSelectionColor = Color.BlueViolet
             .TopLevelGroupOptions.ShowCaption = False
 
@@ -452,7 +452,7 @@ Public Class FrmAnalise
         With Grid
             .DataSource = Nothing
             .DataSource = dtTemp
-            .TableOptions.AllowSelection = CType(129, GridSelectionFlags)
+            .TableOptions.AllowSelection = GridSelectionFlags.Row Or GridSelectionFlags.AlphaBlend
             .TableModel.Options.AlphaBlendSelectionColor = Color.BlueViolet
             .TopLevelGroupOptions.ShowCaption = False
 
@@ -550,7 +550,7 @@ Public Class FrmAnalise
         With Grid
             .DataSource = Nothing
             .DataSource = dtFinal
-            .TableOptions.AllowSelection = CType(129, GridSelectionFlags)
+            .TableOptions.AllowSelection = GridSelectionFlags.Row Or GridSelectionFlags.AlphaBlend
             .TableModel.Options.AlphaBlendSelectionColor = Color.BlueViolet
             .TopLevelGroupOptions.ShowCaption = False
 

@@ -140,7 +140,7 @@ Partial Public Class FrmAssistencia
 
     Sub ActGrelha(ByVal Grid As GridGroupingControl, ByVal bPodeAdicionar As Boolean, ByVal bPodeApagar As Boolean, ByVal bPodeEditar As Boolean)
         With Grid
-            .GridVisualStyles = CType(9, Syncfusion.Windows.Forms.GridVisualStyles)
+            .GridVisualStyles = Syncfusion.Windows.Forms.GridVisualStyles.Metro
             .Table.DefaultRecordRowHeight = 20
             .Table.DefaultColumnHeaderRowHeight = 20
             .TableOptions.AllowSortColumns = False

@@ -59,7 +59,7 @@ Partial Class FrmListaOrdens
         Me.Grid.BackColor = System.Drawing.SystemColors.Control
         Me.Grid.Location = New System.Drawing.Point(5, 187)
         Me.Grid.Name = "Grid"
-        Me.Grid.ShowCurrentCellBorderBehavior = CType(4, Syncfusion.Windows.Forms.Grid.GridShowCurrentCellBorder)
+        Me.Grid.ShowCurrentCellBorderBehavior = Syncfusion.Windows.Forms.Grid.GridShowCurrentCellBorder.GrayWhenLostFocus
         Me.Grid.Size = New System.Drawing.Size(1173, 497)
         Me.Grid.TabIndex = 259
         Me.Grid.Text = "GridGroupingControl1"

@@ -130,13 +130,13 @@ Public Class FrmListaOrdens
 
     Sub ActGrelha(ByVal bPodeAdicionar As Boolean, ByVal bPodeApagar As Boolean, ByVal bPodeEditar As Boolean)
         With Me.Grid
-            .GridVisualStyles = CType(9, Syncfusion.Windows.Forms.GridVisualStyles)
+            .GridVisualStyles = Syncfusion.Windows.Forms.GridVisualStyles.Metro
             .EnableAutoSize = True
             .Table.DefaultRecordRowHeight = 20
             .Table.DefaultColumnHeaderRowHeight = 20
-            .AllowedOptimizations = CType(1, Syncfusion.Grouping.EngineOptimizations)
+            .AllowedOptimizations = Syncfusion.Grouping.EngineOptimizations.DisableCounters
             .TableOptions.AllowSortColumns = True
-            .TableOptions.ListBoxSelectionColorOptions = CType(1, GridListBoxSelectionColorOptions)
+            .TableOptions.ListBoxSelectionColorOptions = GridListBoxSelectionColorOptions.ApplySelectionColor
             .TableDescriptor.AllowEdit = bPodeEditar
             .TableDescriptor.AllowNew = bPodeAdicionar
             .TableDescriptor.AllowRemove = bPodeApagar
@@ -174,7 +174,7 @@ Public Class FrmListaOrdens
             .TableDescriptor.Columns("Data").Appearance.AnyRecordFieldCell.Format = "dd-MM-yyyy"
             .TableDescriptor.Columns("Data").Appearance.AnyRecordFieldCell.HorizontalAlignment = GridHorizontalAlignment.Left
             .TableDescriptor.Columns("Data").Appearance.AnyRecordFieldCell.VerticalAlignment = GridVerticalAlignment.Middle
-            .TableDescriptor.Columns("Data").Appearance.AnyRecordFieldCell.ShowButtons = CType(0, GridShowButtons)
+            .TableDescriptor.Columns("Data").Appearance.AnyRecordFieldCell.ShowButtons = GridShowButtons.Show
             .TableDescriptor.Columns("Data").ReadOnly = True
             .TableDescriptor.Columns("Cliente").Width = 90
             .TableDescriptor.Columns("Cliente").HeaderText = "Cliente"
@@ -191,7 +191,7 @@ Public Class FrmListaOrdens
             .TableDescriptor.Columns("DataEntrega").Appearance.AnyRecordFieldCell.Format = "dd-MM-yyyy"
             .TableDescriptor.Columns("DataEntrega").Appearance.AnyRecordFieldCell.HorizontalAlignment = GridHorizontalAlignment.Left
             .TableDescriptor.Columns("DataEntrega").Appearance.AnyRecordFieldCell.VerticalAlignment = GridVerticalAlignment.Middle
-            .TableDescriptor.Columns("DataEntrega").Appearance.AnyRecordFieldCell.ShowButtons = CType(0, GridShowButtons)
+            .TableDescriptor.Columns("DataEntrega").Appearance.AnyRecordFieldCell.ShowButtons = GridShowButtons.Show
             ' DataEntrega stays in the data and is formatted, but it is not shown as a column.
             .TableDescriptor.VisibleColumns.Remove("DataEntrega")
             .TableDescriptor.Columns("Garantia").Width = 55
