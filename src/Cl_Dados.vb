@@ -31,7 +31,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM isi_Utilizadores order by Nome "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -45,7 +45,7 @@ Public Class Cl_Dados
         sSql = sSql & " From Clientes"
         sSql = sSql & " WHERE (Codigo = N'" & TextoSql(sCodigo) & "'  )"
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -60,7 +60,7 @@ Public Class Cl_Dados
         sSql &= " From Fornec"
         sSql = sSql & " WHERE (Codigo = N'" & TextoSql(sCodigo) & "'  )"
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -76,7 +76,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM Clientes where Codigo>'' Order by Codigo "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
 
@@ -90,7 +90,7 @@ Public Class Cl_Dados
         sSql = sSql & " WHERE (CodEntidade = '" & TextoSql(sCodEntidade) & "') "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -103,7 +103,7 @@ Public Class Cl_Dados
         sSql &= "From isi_ELBEREN_Equipamentos as e "
         sSql = sSql & " WHERE (e.NS = N'" & TextoSql(sCodigo) & "')"
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -119,7 +119,7 @@ Public Class Cl_Dados
         sql = "DELETE FROM isi_ELBEREN_Equipamentos WHERE (NS = N'" & TextoSql(sCodigo) & "')"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Sucesso = cDados.ExecutaSql(sql)
         cDados = Nothing
@@ -136,7 +136,7 @@ Public Class Cl_Dados
         sql = sql & " WHERE (NS = N'" & TextoSql(sCodigo) & "')"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         ' The SELECT limits the rows DataTable_Set is given to the equipment with this NS.
         Sucesso = cDados.DataTable_Set(dtIn, sql)
@@ -150,7 +150,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM isi_ELBEREN_Equipamentos as e  Order by e.NS "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
         Return dt
@@ -165,7 +165,7 @@ Public Class Cl_Dados
         sSql = sSql & " where ArtouDes=-1 and Inactivo=0 Order by Codigo"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
         Return dt
@@ -179,7 +179,7 @@ Public Class Cl_Dados
         sSql = sSql & " where ArtouDes<>-1 and Inactivo=0 Order by Codigo"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
         Return dt
@@ -194,7 +194,7 @@ Public Class Cl_Dados
         sSql = sSql & " Order by b.Codigo"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
         Return dt
@@ -208,7 +208,7 @@ Public Class Cl_Dados
         sSql = sSql & " where Inactivo=0 Order by Codigo"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
         Return dt
@@ -221,7 +221,7 @@ Public Class Cl_Dados
         sSql = sSql & " where  o.NoOrdem=" & lOrdem & " "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
         Return dt
@@ -237,7 +237,7 @@ Public Class Cl_Dados
         sSql = sSql & " where  o.NoOrdem=" & lOrdem & " "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
         Return dt
@@ -253,7 +253,7 @@ Public Class Cl_Dados
         sSql = sSql & " where  s.NoOrdem=" & lOrdem & " "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
         Return dt
@@ -267,7 +267,7 @@ Public Class Cl_Dados
         sql = "DELETE FROM isi_ELBEREN_Parametros WHERE Numero = " & iNumero & " "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Sucesso = cDados.ExecutaSql(sql)
         cDados = Nothing
@@ -283,7 +283,7 @@ Public Class Cl_Dados
         sql = sql & " WHERE Numero = " & iNumero & " "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         ' The SELECT limits the rows DataTable_Set is given to parameter set iNumero.
         Sucesso = cDados.DataTable_Set(dtIn, sql)
@@ -297,7 +297,7 @@ Public Class Cl_Dados
         sSql = sSql & "From isi_ELBEREN_Parametros"
         sSql = sSql & " WHERE Numero = " & iNumero & " "
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -312,7 +312,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM isi_Utilizadores order by Nome "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
         Return dt
@@ -326,7 +326,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM isi_Utilizadores order by CodUtil "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -340,7 +340,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM Armazens order by Codigo "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -354,7 +354,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM Unid order by Cod "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -368,7 +368,7 @@ Public Class Cl_Dados
         sSql = sSql & " where a.Codigo='" & TextoSql(sArt) & "' "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -382,7 +382,7 @@ Public Class Cl_Dados
         sSql = sSql & " where a.Codigo='" & TextoSql(sArm) & "' "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -395,7 +395,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM isi_Utilizadores Where CodUtil='" & TextoSql(sTec) & "'  "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -409,7 +409,7 @@ Public Class Cl_Dados
         sSql = sSql & " where a.Artigo='" & TextoSql(sArt) & "' and a.Armazem='" & TextoSql(sArm) & "' "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -424,7 +424,7 @@ Public Class Cl_Dados
         sSql = sSql & " where Cod='" & TextoSql(sUn) & "' "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -512,7 +512,7 @@ Public Class Cl_Dados
         sSql = sSql & " Order by  o.Data,o.NoOrdem"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -526,7 +526,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM isi_ELBEREN_Ordem_Cab as o "
         sSql = sSql & " where  o.NoOrdem=" & lOrdem & " "
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -631,7 +631,7 @@ Public Class Cl_Dados
 
         sSql = "SELECT  coalesce(max(noOrdem),0) as MaxOrdem  from isi_ELBEREN_Ordem_Cab "
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -663,7 +663,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM isi_ELBEREN_Ordens_Opera as o "
         sSql = sSql & " where  o.NoOrdem=" & lOrdem & " and o.Id=" & Id & " "
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -726,7 +726,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM isi_ELBEREN_Ordens_Mat as o "
         sSql = sSql & " where  o.NoOrdem=" & lOrdem & " and o.Id=" & Id & " "
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -740,7 +740,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM isi_ELBEREN_ServicoExterno as o "
         sSql = sSql & " where  o.NoOrdem=" & lOrdem & " and o.Id=" & Id & " "
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -843,11 +843,10 @@ Public Class Cl_Dados
     ''' earlier ones must be added after them.
     ''' </summary>
     Public Function GravaemTransacao(ByVal sqlLista As List(Of String)) As Boolean
-        Dim svar As String = String.Empty
         Dim Sucesso As Boolean = False
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Sucesso = cDados.ExecutaSqlEmTransacao(sqlLista)
         cDados = Nothing
@@ -896,7 +895,7 @@ Public Class Cl_Dados
         sql = "DELETE FROM isi_ELBEREN_Ordem_Cab WHERE (NoOrdem = " & lOrdem & ")"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Sucesso = cDados.ExecutaSql(sql)
         cDados = Nothing
@@ -911,7 +910,7 @@ Public Class Cl_Dados
         sql = "DELETE FROM isi_ELBEREN_Clientes WHERE (NoOrdem = " & lOrdem & ")"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Sucesso = cDados.ExecutaSql(sql)
         cDados = Nothing
@@ -926,7 +925,7 @@ Public Class Cl_Dados
         sSql = sSql & " FROM CodPost"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -943,7 +942,7 @@ Public Class Cl_Dados
         sSql = sSql & " WHERE (Cod = N'" & TextoSql(sCodigo) & "')"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -957,7 +956,7 @@ Public Class Cl_Dados
         sSql = sSql & " WHERE (NoOrdem = " & lOrdem & "  )"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1012,7 +1011,7 @@ Public Class Cl_Dados
         sSql = sSql & " inner Join isi_ELBEREN_Equipamentos as e ON e.NS=o.Equipamento"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1028,7 +1027,7 @@ Public Class Cl_Dados
         sSql = sSql & " WHERE (Codigo = N'" & TextoSql(sCodigo) & "')"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1045,7 +1044,7 @@ Public Class Cl_Dados
         sSql = sSql & " Order by Nome"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1061,7 +1060,7 @@ Public Class Cl_Dados
         sSql = sSql & " WHERE (Nome = N'" & TextoSql(sDescr) & "')"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1077,7 +1076,7 @@ Public Class Cl_Dados
         sSql = sSql & " WHERE (b.Codigo = N'" & TextoSql(sBarras) & "')"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1126,7 +1125,7 @@ Public Class Cl_Dados
         sSql = sSql & " Order by  o.Data,o.NoOrdem"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1142,7 +1141,7 @@ Public Class Cl_Dados
         ' earlier year returns no rows.
         sSql = sSql & " where  Ano=" & Year(Now) & " and TpDoc='" & TextoSql(sTp) & "' and Serie='0' and NumDoc=" & lNumeroDoc & " "
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1189,7 +1188,7 @@ Public Class Cl_Dados
         sSql = sSql & " Order by  o.DataPrevista,o.NoOrdem"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1212,7 +1211,7 @@ Public Class Cl_Dados
         sSql = sSql & " Order by  o.Data,o.NoOrdem"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1238,7 +1237,7 @@ Public Class Cl_Dados
         sSql = sSql & " Order by c.Data "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1263,7 +1262,7 @@ Public Class Cl_Dados
         sSql = sSql & " Order by Concat(c.Tecnico,'-',coalesce(u.Nome,'')),c.Data "
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1287,7 +1286,7 @@ Public Class Cl_Dados
         sSql = sSql & " c.Data"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1325,7 +1324,7 @@ Public Class Cl_Dados
         sSql = sSql & " Group by c.Data, c.NoOrdem, c.Cliente, coalesce(cl.Nome,''),c.Tecnico ,c.DataEntrega"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing
@@ -1339,7 +1338,7 @@ Public Class Cl_Dados
         sSql = sSql & " From ParamApl"
 
         Dim cDados As New Geral.AcessoDados
-        cDados.ConectionString = mySession.ConnectionString.ToString
+        cDados.ConectionString = mySession.ConnectionString
 
         Dim dt As DataTable = cDados.DataTable_Get(sSql)
         cDados = Nothing

@@ -63,7 +63,7 @@ Public Class Cl_EnviarMail
                 Return True
             End Using
         Catch ex As Exception
-            sErro = Err.Description.ToString
+            sErro = Err.Description
             Return False
         End Try
     End Function

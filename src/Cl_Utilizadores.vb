@@ -13,7 +13,7 @@ Public Class Cl_Utilizadores
 
         Try
 
-            MySql.ConectionString = Variaveis.mySession.ConnectionString.ToString()
+            MySql.ConectionString = Variaveis.mySession.ConnectionString
             sSql = "DELETE FROM isi_Utilizadores WHERE (CodUtil = '" & Replace(sCodigo, "'", "''") & "')"
             bRet = MySql.ExecutaSql(sSql)
             sSql = "DELETE FROM isi_Utilizadores_EXT Where (CodUtil = '" & Replace(sCodigo, "'", "''") & "')"
@@ -32,7 +32,7 @@ Public Class Cl_Utilizadores
 
         Dim sSql As String = String.Empty
         Dim MySql As New Geral.AcessoDados()
-        MySql.ConectionString = Variaveis.mySession.ConnectionString.ToString()
+        MySql.ConectionString = Variaveis.mySession.ConnectionString
         Dim dt As DataTable
         Dim bRet As Boolean = False
         ' The deletes and inserts stand or fall together, so a failed insert leaves the user as it was.
@@ -108,7 +108,7 @@ Public Class Cl_Utilizadores
         sSql += " WHERE  (u.CodUtil = '" & Replace(sCodigo, "'", "''") & "')"
 
         Dim MySql As New Geral.AcessoDados
-        MySql.ConectionString = Variaveis.mySession.ConnectionString.ToString()
+        MySql.ConectionString = Variaveis.mySession.ConnectionString
         dt = MySql.DataTable_Get(sSql)
 
         MySql = Nothing
@@ -125,7 +125,7 @@ Public Class Cl_Utilizadores
 
         Try
             Dim MySql As New Geral.AcessoDados
-            MySql.ConectionString = Variaveis.mySession.ConnectionString.ToString()
+            MySql.ConectionString = Variaveis.mySession.ConnectionString
             dt = MySql.DataTable_Get(sSql)
 
             MySql = Nothing
@@ -153,7 +153,7 @@ Public Class Cl_Utilizadores
 
         Try
             Dim MySql As New Geral.AcessoDados
-            MySql.ConectionString = Variaveis.mySession.ConnectionString.ToString()
+            MySql.ConectionString = Variaveis.mySession.ConnectionString
             dt = MySql.DataTable_Get(sSql)
             MySql = Nothing
         Catch ex As Exception
@@ -179,7 +179,7 @@ Public Class Cl_Utilizadores
         sSql += " WHERE        (u.CodUtil = N'" & Replace(sUser, "'", "''") & "')"
         Try
             Dim MySql As New Geral.AcessoDados
-            MySql.ConectionString = Variaveis.mySession.ConnectionString.ToString()
+            MySql.ConectionString = Variaveis.mySession.ConnectionString
             dt = MySql.DataTable_Get(sSql)
             If dt.Rows.Count > 0 Then
                 sNome = dt.Rows(0).Item("Nome").ToString()

@@ -718,8 +718,6 @@ Public Class FrmAnalise
 
         Dim r As Rectangle = e.DrawRectangle
 
-        Dim headerRect As SizeF = New SizeF(r.Width \ 3, (r.Height * 0.8F))
-
         Dim clr As Color = Color.Black
         Dim br As Brush = New SolidBrush(clr)
 
@@ -728,7 +726,6 @@ Public Class FrmAnalise
 
         'Default documento
         Dim strTitulo As String = ""
-        Dim strPessoa As String = ""
 
         sf.Alignment = StringAlignment.Center
         sf.LineAlignment = StringAlignment.Near

@@ -199,10 +199,10 @@ Partial Public Class FrmAssistencia
         End If
 
         'Ver se tem linha operacionais
-        k = CType(Grid_Opera.Table, Syncfusion.Grouping.Table).Records.Count - 1
+        k = Grid_Opera.Table.Records.Count - 1
 
         For i = 0 To k
-            oRecord = CType(Grid_Opera.Table, Syncfusion.Grouping.Table).Records(i)
+            oRecord = Grid_Opera.Table.Records(i)
             ' Rows with no Descritor or with quantity 0 are skipped. They are neither saved nor
             ' deleted here.
             If Not IsDBNull(oRecord.GetValue("Descritor")) And RotinasBase.TransformaEmDouble(oRecord.GetValue("Qtd")) > 0 Then
@@ -263,10 +263,10 @@ Partial Public Class FrmAssistencia
             GravaConsumos(vNumDoc, vTipoDoc)
         End If
 
-        k = CType(Grid_Materiais.Table, Syncfusion.Grouping.Table).Records.Count - 1
+        k = Grid_Materiais.Table.Records.Count - 1
 
         For i = 0 To k
-            oRecord = CType(Grid_Materiais.Table, Syncfusion.Grouping.Table).Records(i)
+            oRecord = Grid_Materiais.Table.Records(i)
             If Not IsDBNull(oRecord.GetValue("Artigo")) And RotinasBase.TransformaEmDouble(oRecord.GetValue("Qtd")) > 0 Then
                 'Esta preenchido e a Qtd maior que 0
                 oTable = oDados.LerLinhaMat(RotinasBase.TransformaEmLong(Me.Tb_Numero.Text), RotinasBase.TransformaEmLong(oRecord.GetValue("Id")))
@@ -337,10 +337,10 @@ Partial Public Class FrmAssistencia
             Next
         End If
 
-        k = CType(Grid_Externo.Table, Syncfusion.Grouping.Table).Records.Count - 1
+        k = Grid_Externo.Table.Records.Count - 1
 
         For i = 0 To k
-            oRecord = CType(Grid_Externo.Table, Syncfusion.Grouping.Table).Records(i)
+            oRecord = Grid_Externo.Table.Records(i)
             ' An external line is saved only when it has both a supplier and a Descritor. Its
             ' amount is not checked.
             If Not IsDBNull(oRecord.GetValue("Fornec")) And Not IsDBNull(oRecord.GetValue("Descritor")) Then
@@ -489,7 +489,7 @@ Partial Public Class FrmAssistencia
         Dim cCliente As String
         cCliente = oClientes.ListaClientes()
         If cCliente > "" Then
-            Me.Tb_Cliente.Text = cCliente.ToString
+            Me.Tb_Cliente.Text = cCliente
             Me.Tb_Cliente.Select()
             ' TAB moves focus on from the client field as if the code had been typed. bValidar
             ' records whether a client was picked.

@@ -48,7 +48,7 @@ Partial Public Class FrmAssistencia
                     Exit Sub
                 End If
 
-                oData = oDados.LerCliente(Tb_Cliente.Text.ToString)
+                oData = oDados.LerCliente(Tb_Cliente.Text)
                 If oData.Rows.Count > 0 Then
                     Tb_NomeCli.Text = oData.Rows(0)("Nome").ToString
                     Tb_Morada.Text = oData.Rows(0)("Morada").ToString
@@ -146,7 +146,7 @@ Partial Public Class FrmAssistencia
 
             ' The client details for the order come from the order number, not from Tb_Cliente, so
             ' they load without going through the client Validating.
-            LerCliente_ATI(TransformaEmLong(lNumero))
+            LerCliente_ATI(lNumero)
 
             ' Zero means no warranty. Any other stored value checks the box.
             If oData.Rows(0)("Garantia") = 0 Then

@@ -6,7 +6,6 @@ Imports Geral.ini
 ''' </summary>
 Public Class FrmConfigMail
     Inherits System.Windows.Forms.Form
-    Private myQueroSair As Boolean = False
     Friend WithEvents Tb_Servidor As New TextBox With {.Location = New Point(120, 15), .Width = 250}
     Friend WithEvents Tb_Porta As New TextBox With {.Location = New Point(120, 45), .Width = 60}
     Friend WithEvents Tb_Conta As New TextBox With {.Location = New Point(120, 75), .Width = 250}
@@ -65,7 +64,6 @@ Public Class FrmConfigMail
     End Sub
 
     Private Sub bt_sair_Click(sender As Object, e As EventArgs) Handles bt_sair.Click
-        myQueroSair = True
         Me.Close()
     End Sub
 End Class

@@ -13,7 +13,7 @@ Public Class FrmListaOrdens
     Dim myQueroSair As Boolean = False
 
     Private Sub FrmListaOrdens_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim dt As New DataTable
+        Dim dt As DataTable
         Dim mydtView As DataView
         Dim mydt As DataTable
         ' Centres the form in the working area, which leaves out the taskbar; the integer division
@@ -38,7 +38,7 @@ Public Class FrmListaOrdens
         Cb_Estado.SelectedIndex = 0
 
         'ComboBox Tecnicos Resolução
-        Dim drRes As DataRow = dt.NewRow
+        Dim drRes As DataRow
         ' The blank row lets the technician filter be left empty; sorting on CodResol puts the
         ' empty code first, so the blank entry is selected by default.
         dt = oDados.ListaTecnicosAtr
@@ -88,7 +88,7 @@ Public Class FrmListaOrdens
         ' Any non-empty code counts as a pick; in VB string comparison Nothing equals "", so a
         ' cancelled list leaves the box unchanged.
         If Temp > "" Then
-            Me.Tb_Cliente.Text = Temp.ToString
+            Me.Tb_Cliente.Text = Temp
             Me.Tb_Cliente.Select()
             ' After a client is filled in, focus moves past the client box as if the user had
             ' pressed Tab.

@@ -117,7 +117,6 @@ Public Class FrmParametros
         Me.Tb_Remete.Text = Ini.Ler("EMAIL_Clientes", "Remetente", False)
 
         Dim myImprList As String
-        Dim myPrintDoc As New System.Drawing.Printing.PrintDocument
         ' The lists must be filled before Text is set so the saved printer name can be
         ' selected.
         For Each myImprList In System.Drawing.Printing.PrinterSettings.InstalledPrinters
@@ -139,15 +138,15 @@ Public Class FrmParametros
                 ' A new row always gets Numero 1, the same key LerParametros reads.
                 Dim myRow As DataRow = myDt.NewRow
                 myRow("Numero") = 1
-                myRow("Setor") = Me.Tb_Setor.Text.ToString()
-                myRow("Arm") = Me.Tb_ArmMP.Text.ToString()
-                myRow("ClienteCF") = Me.Tb_CF.Text.ToString()
-                myRow("TpDocFt") = Me.Tb_TpFt.Text.ToString()
-                myRow("SerieFt") = Me.Tb_SeFt.Text.ToString()
-                myRow("DescFat") = Me.Tb_Desc.Text.ToString()
-                myRow("CustoHora") = TransformaEmDouble(Me.Tb_Hora.Text.ToString())
-                myRow("TpDocCI") = Me.Tb_TpCI.Text.ToString()
-                myRow("SerieCI") = Me.Tb_SeCI.Text.ToString()
+                myRow("Setor") = Me.Tb_Setor.Text
+                myRow("Arm") = Me.Tb_ArmMP.Text
+                myRow("ClienteCF") = Me.Tb_CF.Text
+                myRow("TpDocFt") = Me.Tb_TpFt.Text
+                myRow("SerieFt") = Me.Tb_SeFt.Text
+                myRow("DescFat") = Me.Tb_Desc.Text
+                myRow("CustoHora") = TransformaEmDouble(Me.Tb_Hora.Text)
+                myRow("TpDocCI") = Me.Tb_TpCI.Text
+                myRow("SerieCI") = Me.Tb_SeCI.Text
                 ' Saved as the list index, which is -1 when nothing is selected.
                 myRow("TipoPreco") = Me.cb_Preco.SelectedIndex
                 myRow("CLMail") = Me.Tb_CL.Text
@@ -157,8 +156,8 @@ Public Class FrmParametros
                 Else
                     myRow("Detalhe") = 0
                 End If
-                myRow("TpDocOrc") = Me.Tb_TpOrc.Text.ToString()
-                myRow("SerieOrc") = Me.Tb_SeOrc.Text.ToString()
+                myRow("TpDocOrc") = Me.Tb_TpOrc.Text
+                myRow("SerieOrc") = Me.Tb_SeOrc.Text
                 If Me.Cb_Barras.Checked Then
                     myRow("Barras") = 1
                 Else
@@ -169,15 +168,15 @@ Public Class FrmParametros
                 myDt.Rows.Add(myRow)
             Else
                 myDt.Rows(0)("Numero") = 1
-                myDt.Rows(0)("Setor") = Me.Tb_Setor.Text.ToString()
-                myDt.Rows(0)("Arm") = Me.Tb_ArmMP.Text.ToString()
-                myDt.Rows(0)("ClienteCF") = Me.Tb_CF.Text.ToString()
-                myDt.Rows(0)("TpDocFt") = Me.Tb_TpFt.Text.ToString()
-                myDt.Rows(0)("SerieFt") = Me.Tb_SeFt.Text.ToString()
-                myDt.Rows(0)("DescFat") = Me.Tb_Desc.Text.ToString()
-                myDt.Rows(0)("CustoHora") = TransformaEmDouble(Me.Tb_Hora.Text.ToString())
-                myDt.Rows(0)("TpDocCI") = Me.Tb_TpCI.Text.ToString()
-                myDt.Rows(0)("SerieCI") = Me.Tb_SeCI.Text.ToString()
+                myDt.Rows(0)("Setor") = Me.Tb_Setor.Text
+                myDt.Rows(0)("Arm") = Me.Tb_ArmMP.Text
+                myDt.Rows(0)("ClienteCF") = Me.Tb_CF.Text
+                myDt.Rows(0)("TpDocFt") = Me.Tb_TpFt.Text
+                myDt.Rows(0)("SerieFt") = Me.Tb_SeFt.Text
+                myDt.Rows(0)("DescFat") = Me.Tb_Desc.Text
+                myDt.Rows(0)("CustoHora") = TransformaEmDouble(Me.Tb_Hora.Text)
+                myDt.Rows(0)("TpDocCI") = Me.Tb_TpCI.Text
+                myDt.Rows(0)("SerieCI") = Me.Tb_SeCI.Text
                 myDt.Rows(0)("TipoPreco") = Me.cb_Preco.SelectedIndex
                 myDt.Rows(0)("CLMail") = Me.Tb_CL.Text
                 myDt.Rows(0)("CLTel") = Me.Tb_CLTel.Text
@@ -186,8 +185,8 @@ Public Class FrmParametros
                 Else
                     myDt.Rows(0)("Detalhe") = 0
                 End If
-                myDt.Rows(0)("TpDocOrc") = Me.Tb_TpOrc.Text.ToString()
-                myDt.Rows(0)("SerieOrc") = Me.Tb_SeOrc.Text.ToString()
+                myDt.Rows(0)("TpDocOrc") = Me.Tb_TpOrc.Text
+                myDt.Rows(0)("SerieOrc") = Me.Tb_SeOrc.Text
                 If Me.Cb_Barras.Checked Then
                     myDt.Rows(0)("Barras") = 1
                 Else

@@ -56,7 +56,7 @@ Public Class FrmUtilizadores
         mysel = cls.Utilizadores
 
         If mysel > "" Then
-            Tb_codigo.Text = mysel.ToString
+            Tb_codigo.Text = mysel
             Tb_codigo.Select()
             SendKeys.Send("{TAB}")
         Else
@@ -98,20 +98,20 @@ Public Class FrmUtilizadores
             If rsMode = RsTipo.NewRecord Then
                 Dim dtRow As DataRow
                 dtRow = dtUtil.NewRow
-                dtRow("CodUtil") = Tb_codigo.Text.ToString
-                dtRow("Nome") = tb_nome.Text.ToString
-                dtRow("Password") = tb_password.Text.ToString
+                dtRow("CodUtil") = Tb_codigo.Text
+                dtRow("Nome") = tb_nome.Text
+                dtRow("Password") = tb_password.Text
                 dtRow("Nivel") = cb_Nivel.SelectedIndex
-                dtRow("eMail") = Tb_Mail.Text.ToString
-                dtRow("CustoHora") = RotinasBase.TransformaEmDouble(Tb_CustoHora.Text.ToString)
+                dtRow("eMail") = Tb_Mail.Text
+                dtRow("CustoHora") = RotinasBase.TransformaEmDouble(Tb_CustoHora.Text)
                 dtUtil.Rows.Add(dtRow)
 
             Else
-                dtUtil.Rows(0).Item("Nome") = tb_nome.Text.ToString
-                dtUtil.Rows(0).Item("Password") = tb_password.Text.ToString
+                dtUtil.Rows(0).Item("Nome") = tb_nome.Text
+                dtUtil.Rows(0).Item("Password") = tb_password.Text
                 dtUtil.Rows(0).Item("Nivel") = cb_Nivel.SelectedIndex
-                dtUtil.Rows(0).Item("eMail") = Tb_Mail.Text.ToString
-                dtUtil.Rows(0).Item("CustoHora") = RotinasBase.TransformaEmDouble(Tb_CustoHora.Text.ToString)
+                dtUtil.Rows(0).Item("eMail") = Tb_Mail.Text
+                dtUtil.Rows(0).Item("CustoHora") = RotinasBase.TransformaEmDouble(Tb_CustoHora.Text)
 
             End If
 
@@ -150,7 +150,7 @@ Public Class FrmUtilizadores
         If MsgBox("Confirma a anulação do Utilizador? ", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Assistências") = MsgBoxResult.Yes Then
             Dim cls As Cl_Utilizadores
             cls = New Cl_Utilizadores
-            Resp = cls.Apagar(Tb_codigo.Text.ToString)
+            Resp = cls.Apagar(Tb_codigo.Text)
             If Resp = True Then
                 LimpaForm()
                 Tb_codigo.Select()
@@ -180,7 +180,7 @@ Public Class FrmUtilizadores
 
     Private Sub Tb_CustoHora_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tb_CustoHora.LostFocus
         Dim Valor As Decimal
-        Valor = CDec(RotinasBase.TransformaEmDouble(Tb_CustoHora.Text.ToString))
+        Valor = CDec(RotinasBase.TransformaEmDouble(Tb_CustoHora.Text))
         Tb_CustoHora.Text = Valor.ToString("n2")
     End Sub
 

@@ -11,7 +11,7 @@ Public Class cl_DataBaseUpdate
 
         sSql = "SELECT VersaoCatalogo FROM  isi_sistema WHERE  (Numero = " & 69 & ")"
 
-        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString.ToString}
+        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString}
         dt = acessoDados.DataTable_Get(sSql)
         acessoDados = Nothing
 
@@ -58,7 +58,7 @@ Public Class cl_DataBaseUpdate
         Dim sLine As String
         Dim sLote As String = String.Empty
 
-        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString.ToString}
+        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString}
 
         Try
 
@@ -83,7 +83,7 @@ Public Class cl_DataBaseUpdate
 
         Catch ex As Exception
 
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
             bValidado = False
         End Try
 
@@ -100,7 +100,7 @@ Public Class cl_DataBaseUpdate
         ' iVersao is an Integer, so the concatenation adds only digits and an optional minus sign.
         sSql = "UPDATE  isi_sistema SET VersaoCatalogo =" & iVersao & " WHERE  (Numero = " & 69 & ")"
 
-        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString.ToString}
+        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString}
         bValidado = acessoDados.ExecutaSql(sSql)
 
         Return bValidado
@@ -114,7 +114,7 @@ Public Class cl_DataBaseUpdate
     ''' </summary>
     Sub CriarTabelas()
         Dim sSql As String = String.Empty
-        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString.ToString}
+        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString}
         sSql = "CREATE Table [dbo].[isi_Utilizadores]("
         sSql += " [CodUtil] [nvarchar](10) Not NULL,    [Nome] [nvarchar](50) NULL,    [Password] [nvarchar](10) NULL,    [eMail] [nvarchar](50) NULL,"
         sSql += " [CustoHora] [money] NULL,"
@@ -284,7 +284,7 @@ Public Class cl_DataBaseUpdate
     ''' </summary>
     Sub Compatibiliza01()
         Dim sSql As String = String.Empty
-        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString.ToString}
+        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString}
         sSql = "ALTER TABLE  isi_ELBEREN_Parametros ADD"
         sSql += "[TpDocOrc] [nvarchar](3) NULL,    [SerieOrc] [nvarchar](10) NULL"
         acessoDados.ExecutaSql(sSql)
@@ -298,7 +298,7 @@ Public Class cl_DataBaseUpdate
 
     Sub Compatibiliza02()
         Dim sSql As String = String.Empty
-        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString.ToString}
+        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString}
         sSql = "ALTER TABLE  isi_ELBEREN_Parametros ADD"
         sSql += "[Barras] smallint null"
         acessoDados.ExecutaSql(sSql)
@@ -314,7 +314,7 @@ Public Class cl_DataBaseUpdate
     ''' </summary>
     Sub Compatibiliza03()
         Dim sSql As String = String.Empty
-        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString.ToString}
+        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString}
         sSql = "ALTER TABLE  isi_ELBEREN_Ordem_Cab ADD"
         sSql += " Modelo nvarchar(20) Null, Marca nvarchar(20) Null, Acessorios nvarchar(20) Null, RefCli nvarchar(20) Null"
         acessoDados.ExecutaSql(sSql)
@@ -373,7 +373,7 @@ Public Class cl_DataBaseUpdate
     ''' </summary>
     Sub Compatibiliza04()
         Dim sSql As String = String.Empty
-        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString.ToString}
+        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString}
         sSql = "ALTER Table isi_ELBEREN_Ordem_Cab "
         sSql += " ALTER COLUMN Acessorios nvarchar (50)  NULL"
         acessoDados.ExecutaSql(sSql)
@@ -441,7 +441,7 @@ Public Class cl_DataBaseUpdate
 
     Sub Compatibiliza05()
         Dim sSql As String = String.Empty
-        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString.ToString}
+        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString}
         sSql = "ALTER TABLE  isi_ELBEREN_Parametros ADD"
         sSql += "[ClTel] [nvarchar](3) NULL"
         acessoDados.ExecutaSql(sSql)
@@ -453,7 +453,7 @@ Public Class cl_DataBaseUpdate
 
     Sub Compatibiliza06()
         Dim sSql As String = String.Empty
-        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString.ToString}
+        Dim acessoDados As Geral.AcessoDados = New Geral.AcessoDados With {.ConectionString = mySession.ConnectionString}
         sSql = "ALTER TABLE  isi_ELBEREN_Ordem_Cab ADD"
         sSql += "[Obs] Ntext NULL,DataTerminada datetime Null, DataEncerrada Datetime null"
         acessoDados.ExecutaSql(sSql)

@@ -3,7 +3,6 @@ Public Class cl_Listas
         Dim MyUtil As New ELBEREN.Cl_Utilizadores
         Dim dt As New DataTable
         Dim sCodigo As String = String.Empty
-        Dim sDesc As String = String.Empty
         Dim Registo As Syncfusion.Grouping.Record
 
 
@@ -34,7 +33,6 @@ Public Class cl_Listas
         Dim MyCliente As New cl_Dados
         Dim dt As New DataTable
         Dim sCodigo As String = String.Empty
-        Dim sDesc As String = String.Empty
         Dim Registo As Syncfusion.Grouping.Record
         Dim oSel As New Geral.Lista
         Try
@@ -63,7 +61,6 @@ Public Class cl_Listas
         Dim MyEquipamento As New cl_Dados
         Dim dt As New DataTable
         Dim sCodigo As String = String.Empty
-        Dim sDesc As String = String.Empty
         Dim Registo As Syncfusion.Grouping.Record
         Dim oSel As New Geral.Lista
         Try
@@ -91,7 +88,6 @@ Public Class cl_Listas
         Dim MyPostais As New cl_Dados
         Dim dt As New DataTable
         Dim sCodigo As String = String.Empty
-        Dim sDesc As String = String.Empty
         Dim Registo As Syncfusion.Grouping.Record
         Dim oSel As New Geral.Lista
         Try
@@ -119,7 +115,6 @@ Public Class cl_Listas
         Dim MyCliente As New cl_Dados
         Dim dt As New DataTable
         Dim sCodigo As String = String.Empty
-        Dim sDesc As String = String.Empty
         Dim Registo As Syncfusion.Grouping.Record
         Dim oSel As New Geral.Lista
         Try
@@ -157,7 +152,6 @@ Public Class cl_Listas
         Dim MyArtigo As New cl_Dados
         Dim dt As New DataTable
         Dim sCodigo As String = String.Empty
-        Dim sDesc As String = String.Empty
         Dim Registo As Syncfusion.Grouping.Record
         Dim oSel As New Geral.Lista
         Try
@@ -186,7 +180,6 @@ Public Class cl_Listas
         Dim MyArtigo As New cl_Dados
         Dim dt As New DataTable
         Dim sCodigo As String = String.Empty
-        Dim sDesc As String = String.Empty
         Dim Registo As Syncfusion.Grouping.Record
         Dim oSel As New Geral.Lista
         Try
@@ -214,7 +207,6 @@ Public Class cl_Listas
         Dim Mydados As New cl_Dados
         Dim dt As New DataTable
         Dim sCodigo As String = String.Empty
-        Dim sDesc As String = String.Empty
         Dim Registo As Syncfusion.Grouping.Record
         Dim oSel As New Geral.Lista
         Try
