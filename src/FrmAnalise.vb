@@ -13,10 +13,6 @@ Public Class FrmAnalise
 
     Dim oDados As New Cl_Dados
 
-    ''' <summary>
-    ''' The form is centred in the working area with integer division. For example, a 610-high form
-    ''' on a 1040-high working area gets a Top of 520 − 305 = 215.
-    ''' </summary>
     Private Sub FrmAnalise_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.Top = My.Computer.Screen.WorkingArea.Height \ 2 - Me.Height \ 2
         Me.Left = My.Computer.Screen.WorkingArea.Width \ 2 - Me.Width \ 2

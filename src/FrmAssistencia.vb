@@ -82,36 +82,20 @@ Partial Public Class FrmAssistencia
 
 
     ''' <summary>
-    ''' Fields declared with Dim are private to this class and shared by all of its partial files.
     ''' These three are Public so the code that opens the form can set or read them.
     ''' </summary>
     Public bRefresca As Boolean
-    ''' <summary>
-    ''' Long is 64-bit, so inNumero holds every Integer value and more.
-    ''' </summary>
     Public inNumero As Long
     Public bNovaOrdem As Boolean
 
-    ''' <summary>
-    ''' Short holds -32768 to 32767. Converting a wider value outside that range into iEstado or
-    ''' iUserNivel raises OverflowException.
-    ''' </summary>
     Dim iEstado As Short
     Dim bNovoEquip As Boolean
     Dim iUserNivel As Short
-    ''' <summary>
-    ''' These Decimal totals start at 0 and hold exact base-10 amounts, so adding money values does
-    ''' not build up binary rounding error.
-    ''' </summary>
     Dim dTotalMao As Decimal
     Dim dTotalMat As Decimal
     Dim dTotalAssist As Decimal
     Dim dTotalExterno As Decimal
 
-    ''' <summary>
-    ''' These arrays are declared without bounds, so each stays Nothing until ReDim gives it
-    ''' storage. Code that reads Length or loops over one must check for Nothing first.
-    ''' </summary>
     Dim RegistosAApagar_Ext() As Long
     Dim RegistosAApagar_Ope() As Long
     Dim RegistosAApagar_Mat() As Long
@@ -132,19 +116,12 @@ Partial Public Class FrmAssistencia
 
 #Region "Constantes"
 
-    ''' <summary>
-    ''' Private Const values are fixed and cannot be reassigned at run time. Any comparison against
-    ''' them matches these exact strings, including case.
-    ''' </summary>
     Private Const NIFCF As String = "Consumidor Final"
     Private Const SageConf_Bisiness_win As String = "Business.win"
     Private Const SageConf_100c_win As String = "100c.win"
 
 #End Region
 
-    ''' <summary>
-    ''' This field is declared without New, so mDocCom is Nothing until something assigns it.
-    ''' </summary>
     Dim mDocCom As DocumentoComercial
 
 End Class

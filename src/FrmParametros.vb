@@ -22,8 +22,6 @@ Public Class FrmParametros
         UpdateRecord
     End Enum
     Private Sub FrmParametros_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Centres the form on the working area with integer division. For example, a height of
-        ' 1040 and a form of 434 gives 520 - 217 = 303.
         Me.Top = (My.Computer.Screen.WorkingArea.Height \ 2) - (Me.Height \ 2)
         Me.Left = (My.Computer.Screen.WorkingArea.Width \ 2) - (Me.Width \ 2)
         Me.Icon = My.Forms.FrmMain.Icon
