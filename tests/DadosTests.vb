@@ -17,7 +17,7 @@ Public Class DadosTests
         Dim dt As New DataTable
         For Each c In {"NoOrdem", "Data", "Equipamento", "Cliente", "Garantia", "Avaria", "EstadoEquip", "LocalEquip", "Tecnico", "Estado", "Prioridade",
                        "Trabalhos", "DataPrevista", "DataEntrega", "Acessorios", "RefCli", "Obs", "DataTerminada", "DataEncerrada"}
-            dt.Columns.Add(c, If(c.StartsWith("Data"), GetType(Object), GetType(Object)))
+            dt.Columns.Add(c, GetType(Object))
         Next
         dt.Rows.Add(5, #12/1/2026#, "NS1", "C001", 0, "d'água", "", "", "T1", 0, 1, "", DBNull.Value, DBNull.Value, "", "", "", DBNull.Value, DBNull.Value)
         Dim l As New List(Of String)
